@@ -1,0 +1,148 @@
+Imports System.Reflection
+Imports System.Data.SQLite
+
+''' <summary>
+''' Drives the program's forms as a user does: each step answers the next modal window that comes
+''' up (a dialog of the program or a message box) while an action runs.
+''' </summary>
+Module Ui
+    Public Messages As New List(Of String)
+    Private steps As New Queue(Of Action(Of Form))
+    Private handled As New HashSet(Of Form)
+    Private WithEvents poll As Timer
+
+    Sub Reset()
+        Messages.Clear()
+        steps.Clear()
+        handled.Clear()
+    End Sub
+
+    ''' <summary>Runs act; each step answers one modal window, in the order they come up.</summary>
+    Sub Run(ByVal act As Action, ByVal ParamArray answers() As Action(Of Form))
+        If poll Is Nothing Then
+            poll = New Timer With {.Interval = 50}
+            poll.Start()
+        End If
+        For Each a In answers
+            steps.Enqueue(a)
+        Next
+        act()
+        WaitFor(Function() steps.Count = 0, 20000)
+        Assert.AreEqual(0, steps.Count, "windows that did not come up; messages: " & String.Join(" | ", Messages))
+    End Sub
+
+    Private Sub poll_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles poll.Tick
+        handled.RemoveWhere(Function(f) f.IsDisposed OrElse Not f.Visible)
+        Dim top As Form = Application.OpenForms.Cast(Of Form)().LastOrDefault(Function(f) f.Visible AndAlso f.Modal AndAlso Not handled.Contains(f))
+        If top Is Nothing Then Exit Sub
+        handled.Add(top)
+        If steps.Count = 0 Then
+            ' Nothing was to come up: note it and close it so that the test goes on.
+            Messages.Add("unexpected: " & Text(top))
+            top.DialogResult = DialogResult.Cancel
+            Exit Sub
+        End If
+        poll.Stop()
+        Try
+            steps.Dequeue()(top)
+        Finally
+            poll.Start()
+        End Try
+    End Sub
+
+    ''' <summary>The message of a message box, or the title of another window.</summary>
+    Function Text(ByVal f As Form) As String
+        Dim fld As FieldInfo = f.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
+        Return If(fld Is Nothing, f.Text, CStr(fld.GetValue(f)))
+    End Function
+
+    ''' <summary>Answers a message box, noting its message.</summary>
+    Function Answer(ByVal result As DialogResult) As Action(Of Form)
+        Return Sub(f)
+                   Messages.Add(Text(f))
+                   f.DialogResult = result
+               End Sub
+    End Function
+
+    ''' <summary>Fills the login window and presses its login button.</summary>
+    Function Login(ByVal user As String, ByVal pass As String) As Action(Of Form)
+        Return Sub(f)
+                   Dim l As loginFrm = f
+                   l.loginUserTxt.Text = user
+                   l.loginPassTxt.Text = pass
+                   l.loginBtn.PerformClick()
+               End Sub
+    End Function
+
+    Sub WaitFor(ByVal cond As Func(Of Boolean), Optional ByVal ms As Integer = 10000)
+        Dim until As Date = Now.AddMilliseconds(ms)
+        Do While Not cond() AndAlso Now < until
+            Application.DoEvents()
+            Threading.Thread.Sleep(20)
+        Loop
+    End Sub
+
+    Sub Pump(ByVal ms As Integer)
+        WaitFor(Function() False, ms)
+    End Sub
+End Module
+
+''' <summary>Starts and stops the program's main window on a settings file and a root folder of the test's own.</summary>
+Module App
+    Public Root As String
+    Public Port As Integer = 15558
+
+    Function Db() As SQLiteConnection
+        Dim c As New SQLiteConnection("Data Source=" & Path.Combine(Application.StartupPath, "zalronor.db") & ";Version=3;")
+        c.Open()
+        Return c
+    End Function
+
+    Sub Sql(ByVal statement As String)
+        Using c = Db(), cmd As New SQLiteCommand(statement, c)
+            cmd.ExecuteNonQuery()
+        End Using
+    End Sub
+
+    Function Scalar(ByVal statement As String) As Object
+        Using c = Db(), cmd As New SQLiteCommand(statement, c)
+            Return cmd.ExecuteScalar()
+        End Using
+    End Function
+
+    ''' <summary>An empty database and root folder, and a settings file that points at them.</summary>
+    Sub Fresh(Optional ByVal withSettings As Boolean = True)
+        Sql("delete from mr_fenrira_equipment")
+        Sql("delete from mr_channel_recorder")
+        Root = Path.Combine(Path.GetTempPath(), "zalronor-test-" & Guid.NewGuid().ToString("N"))
+        Directory.CreateDirectory(Root)
+        File.Delete(sysIniFile.Replace("\", "/"))
+        Sys_LoginRetryCnt = 0
+        If withSettings Then
+            File.WriteAllText(sysIniFile.Replace("\", "/"), "[System]" & vbCrLf & "LocalListenPort=" & Port & vbCrLf & "RootPath=" & Root & vbCrLf)
+        End If
+    End Sub
+
+    ''' <summary>Shows the main window as the program does at its start.</summary>
+    Function Start(ByVal ParamArray answers() As Action(Of Form)) As mainFrm
+        Dim frm As mainFrm = Global.ZalroNor.My.MyProject.Forms.mainFrm
+        Ui.Run(Sub() frm.Show(), answers)
+        Ui.WaitFor(Function() frm.Visible)
+        Return frm
+    End Function
+
+    Function Unlocked() As mainFrm
+        Dim frm As mainFrm = Start()
+        Ui.Run(Sub() frm.LockBtn.PerformClick(), Ui.Login("admin", "admin"))
+        Return frm
+    End Function
+
+    ''' <summary>Ends the listener and the converter and disposes of the main window.</summary>
+    Sub [Stop]()
+        If Global.ZalroNor.My.MyProject.Forms.m_mainFrm Is Nothing Then Exit Sub
+        Dim frm As mainFrm = Global.ZalroNor.My.MyProject.Forms.mainFrm
+        GetType(mainFrm).GetMethod("ZalroNorClose", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(frm, Nothing)
+        frm.Dispose()
+        Ui.Pump(200)
+    End Sub
+End Module
