@@ -13,7 +13,7 @@ Public Class loginFrm
         If userPass = vbNullString Then
             userPass = "admin" ' 未設定,預設密碼:admin
         Else
-            userPass = DES.DesSecurity.Decrypt(userPass, "login$$$") ' 解密
+            userPass = DES.DesSecurity.Decrypt(userPass, "<lg-key>") ' 解密
         End If
         sysIniT.Close()
         ' 比對

@@ -8,12 +8,20 @@ Module Runner
     <STAThread>
     Function Main(ByVal args() As String) As Integer
         Dim passed As Integer = 0, failed As Integer = 0
+        If args.Length = 2 AndAlso args(0) = "--child" Then
+            ' A part of a test that the program ends by itself (End), run in a process of its own.
+            Dim part As MethodInfo = GetType(Runner).Assembly.GetTypes().Select(Function(x) x.GetMethod(args(1))).First(Function(x) x IsNot Nothing)
+            part.Invoke(Nothing, Nothing)
+            Console.WriteLine("still running")
+            Return 3
+        End If
         For Each t As Type In GetType(Runner).Assembly.GetTypes().Where(Function(x) x.GetCustomAttributes(GetType(TestFixtureAttribute), False).Length > 0).OrderBy(Function(x) x.Name)
             For Each m As MethodInfo In t.GetMethods().Where(Function(x) x.GetCustomAttributes(GetType(TestAttribute), False).Length > 0).OrderBy(Function(x) x.MetadataToken)
                 Dim name As String = t.Name & "." & m.Name
                 If args.Length > 0 AndAlso Not args.Any(Function(a) name.Contains(a)) Then Continue For
                 Dim fixture As Object = Activator.CreateInstance(t)
                 Try
+                    Using New NUnit.Framework.Internal.TestExecutionContext.IsolatedContext()
                     Try
                         Ui.Reset()
                         For Each s In t.GetMethods().Where(Function(x) x.GetCustomAttributes(GetType(SetUpAttribute), False).Length > 0)
@@ -25,6 +33,7 @@ Module Runner
                             s.Invoke(fixture, Nothing)
                         Next
                     End Try
+                    End Using
                     passed += 1
                     Console.WriteLine("PASS " & name)
                 Catch ex As Exception
@@ -36,6 +45,7 @@ Module Runner
             Next
         Next
         Console.WriteLine(passed & " passed, " & failed & " failed")
-        Return If(failed = 0, 0, 1)
+        Environment.Exit(If(failed = 0, 0, 1))
+        Return 0
     End Function
 End Module

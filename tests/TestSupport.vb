@@ -7,12 +7,14 @@ Imports System.Data.SQLite
 ''' </summary>
 Module Ui
     Public Messages As New List(Of String)
+    Public Failures As New List(Of Exception)
     Private steps As New Queue(Of Action(Of Form))
     Private handled As New HashSet(Of Form)
     Private WithEvents poll As Timer
 
     Sub Reset()
         Messages.Clear()
+        Failures.Clear()
         steps.Clear()
         handled.Clear()
     End Sub
@@ -28,26 +30,38 @@ Module Ui
         Next
         act()
         WaitFor(Function() steps.Count = 0, 20000)
+        If Failures.Count > 0 Then Throw New Exception("in a dialog: " & Failures(0).Message, Failures(0))
         Assert.AreEqual(0, steps.Count, "windows that did not come up; messages: " & String.Join(" | ", Messages))
     End Sub
 
     Private Sub poll_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles poll.Tick
-        handled.RemoveWhere(Function(f) f.IsDisposed OrElse Not f.Visible)
         Dim top As Form = Application.OpenForms.Cast(Of Form)().LastOrDefault(Function(f) f.Visible AndAlso f.Modal AndAlso Not handled.Contains(f))
         If top Is Nothing Then Exit Sub
         handled.Add(top)
+        AddHandler top.VisibleChanged, Sub() If Not top.Visible Then handled.Remove(top)
         If steps.Count = 0 Then
             ' Nothing was to come up: note it and close it so that the test goes on.
             Messages.Add("unexpected: " & Text(top))
             top.DialogResult = DialogResult.Cancel
             Exit Sub
         End If
-        poll.Stop()
-        Try
-            steps.Dequeue()(top)
-        Finally
-            poll.Start()
-        End Try
+        ' Run from the message loop, not inside the tick, so that the timer goes on ticking
+        ' while a step brings up the next window.
+        Dim stp As Action(Of Form) = steps.Dequeue()
+        top.BeginInvoke(Sub()
+                            Try
+                                stp(top)
+                            Catch ex As Exception
+                                ' Close the window so that the action that brought it up returns.
+                                Failures.Add(ex)
+                                top.DialogResult = DialogResult.Cancel
+                            End Try
+                        End Sub)
+    End Sub
+
+    ''' <summary>Lets the next step answer a window that stays up.</summary>
+    Sub Again(ByVal f As Form)
+        handled.Remove(f)
     End Sub
 
     ''' <summary>The message of a message box, or the title of another window.</summary>
@@ -71,6 +85,25 @@ Module Ui
                    l.loginUserTxt.Text = user
                    l.loginPassTxt.Text = pass
                    l.loginBtn.PerformClick()
+               End Sub
+    End Function
+
+    ''' <summary>Runs a shared Sub of the tests in a process of its own; gives what it printed and its exit code.</summary>
+    Function Child(ByVal name As String) As String
+        Dim psi As New ProcessStartInfo("mono", "ZalroNor.Tests.exe --child " & name) With {
+            .UseShellExecute = False, .RedirectStandardOutput = True, .WorkingDirectory = Application.StartupPath}
+        Using p As Process = Process.Start(psi)
+            Dim output As String = p.StandardOutput.ReadToEnd()
+            If Not p.WaitForExit(60000) Then p.Kill()
+            Return output & "exit=" & p.ExitCode
+        End Using
+    End Function
+
+    ''' <summary>Answers a message box and prints its message, for a child process.</summary>
+    Function Say(ByVal result As DialogResult) As Action(Of Form)
+        Return Sub(f)
+                   Console.WriteLine("asked: " & Text(f))
+                   f.DialogResult = result
                End Sub
     End Function
 
@@ -123,6 +156,11 @@ Module App
         End If
     End Sub
 
+    ''' <summary>Whether a UDP port of this machine is listened on (Linux's /proc/net/udp).</summary>
+    Function Bound(ByVal port As Integer) As Boolean
+        Return File.ReadAllLines("/proc/net/udp").Skip(1).Any(Function(l) l.Split({" "c}, StringSplitOptions.RemoveEmptyEntries)(1).EndsWith(":" & port.ToString("X4")))
+    End Function
+
     ''' <summary>Shows the main window as the program does at its start.</summary>
     Function Start(ByVal ParamArray answers() As Action(Of Form)) As mainFrm
         Dim frm As mainFrm = Global.ZalroNor.My.MyProject.Forms.mainFrm
@@ -132,6 +170,7 @@ Module App
     End Function
 
     Function Unlocked() As mainFrm
+        Fresh()
         Dim frm As mainFrm = Start()
         Ui.Run(Sub() frm.LockBtn.PerformClick(), Ui.Login("admin", "admin"))
         Return frm
