@@ -180,6 +180,14 @@ Public Class mainFrm
             Sys_Login_Password = DES.DesSecurity.Decrypt(Sys_Login_Password, "<lg-key>")
         End If
 
+        Sys_Delete_Day = Val(ini.ReadValue("System", "DeleteDay"))
+        If Sys_Delete_Day = Nothing Then
+            Sys_Delete_Day = 360
+        End If
+        Sys_Delete_Chk1 = ini.ReadValue("System", "DeleteDataChk1") = Nothing Or Val(ini.ReadValue("System", "DeleteDataChk1")) = 1
+        Sys_Delete_Chk2 = ini.ReadValue("System", "DeleteDataChk2") = Nothing Or Val(ini.ReadValue("System", "DeleteDataChk2")) = 1
+        Sys_Delete_Chk3 = ini.ReadValue("System", "DeleteDataChk3") = Nothing Or Val(ini.ReadValue("System", "DeleteDataChk3")) = 1
+
         Sys_RawDataDir = Sys_RootDir + "\RawData"
         Sys_WavFileDir = Sys_RootDir + "\WavData"
         Sys_LogFileDir = Sys_RootDir + "\Log"
@@ -228,6 +236,7 @@ Public Class mainFrm
         ConverThread.Start()
         RtpAliveTimer.Enabled = True
         ThreadMonitorTimer.Enabled = True
+        DeleteTimer.Enabled = True
 
         ShowMessageTxt.Hide()
         ClearMsgBtn.Hide()
@@ -813,5 +822,52 @@ Public Class mainFrm
     End Sub
 
     Private Sub DeleteTimer_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DeleteTimer.Tick
+        Dim sqlCmd As SQLiteCommand
+        Dim sqlRead As SQLiteDataReader
+        Dim deleteTime As String
+        Dim wavFilePath As String
+        Dim allRawRoot As String
+        Dim strErrMsg As String
+
+        If DBHandle.getSqlConnectState = False Then
+            Exit Sub
+        End If
+        ' StartTime is stored as yyyy/MM/dd HH:mm:ss, so the texts compare in time order.
+        deleteTime = Format(Now.AddDays(-Sys_Delete_Day), "yyyy/MM/dd HH:mm:ss")
+        Try
+            sqlCmd = New SQLiteCommand("select Mac, Channel, FileName from mr_channel_recorder where StartTime < @DeleteTime", DBHandle.getSqlConnectionHandle)
+            sqlCmd.Parameters.AddWithValue("@DeleteTime", deleteTime)
+            sqlRead = sqlCmd.ExecuteReader()
+            While sqlRead.Read
+                wavFilePath = Sys_WavFileDir + "\" + sqlRead.Item("Mac").ToString() + "\" + sqlRead.Item("Channel").ToString() + "\" + sqlRead.Item("FileName").ToString() + ".wav"
+                allRawRoot = Sys_RawDataDir + "\" + sqlRead.Item("Mac").ToString() + "\" + sqlRead.Item("Channel").ToString() + "\" + sqlRead.Item("FileName").ToString()
+                strErrMsg = "MAC=" + sqlRead.Item("Mac").ToString() + ", Channel=" + sqlRead.Item("Channel").ToString() + ", File Name=" + sqlRead.Item("FileName").ToString()
+
+                If Sys_Delete_Chk3 And My.Computer.FileSystem.FileExists(wavFilePath) Then
+                    My.Computer.FileSystem.DeleteFile(wavFilePath)
+                    GeneralService.MR_WiteMessageTxt("已刪除-" + strErrMsg + ".wav")
+                End If
+                If Sys_Delete_Chk2 Then
+                    GeneralService.MR_WiteMessageTxt("已刪除-" + strErrMsg + "-RX.raw / -TX.raw")
+                End If
+                If Sys_Delete_Chk2 And My.Computer.FileSystem.FileExists(allRawRoot + "-RX.raw") Then
+                    My.Computer.FileSystem.DeleteFile(allRawRoot + "-RX.raw")
+                End If
+                If Sys_Delete_Chk2 And My.Computer.FileSystem.FileExists(allRawRoot + "-TX.raw") Then
+                    My.Computer.FileSystem.DeleteFile(allRawRoot + "-TX.raw")
+                End If
+            End While
+            sqlRead.Close()
+
+            If Sys_Delete_Chk1 Then
+                sqlCmd = New SQLiteCommand("delete from mr_channel_recorder where StartTime < @DeleteTime", DBHandle.getSqlConnectionHandle)
+                sqlCmd.Parameters.AddWithValue("@DeleteTime", deleteTime)
+                If sqlCmd.ExecuteNonQuery() > 0 Then
+                    GeneralService.MR_WiteMessageTxt("已刪除-" + deleteTime + " 以前的錄音記錄")
+                End If
+            End If
+        Catch ex As Exception
+            GeneralService.MR_WiteMessageTxt(ex.Message)
+        End Try
     End Sub
 End Class

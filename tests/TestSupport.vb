@@ -144,7 +144,7 @@ Module App
     End Function
 
     ''' <summary>An empty database and root folder, and a settings file that points at them.</summary>
-    Sub Fresh(Optional ByVal withSettings As Boolean = True)
+    Sub Fresh(Optional ByVal withSettings As Boolean = True, Optional ByVal more As String = "")
         Sql("delete from mr_fenrira_equipment")
         Sql("delete from mr_channel_recorder")
         Root = Path.Combine(Path.GetTempPath(), "zalronor-test-" & Guid.NewGuid().ToString("N"))
@@ -152,9 +152,42 @@ Module App
         File.Delete(sysIniFile.Replace("\", "/"))
         Sys_LoginRetryCnt = 0
         If withSettings Then
-            File.WriteAllText(sysIniFile.Replace("\", "/"), "[System]" & vbCrLf & "LocalListenPort=" & Port & vbCrLf & "RootPath=" & Root & vbCrLf)
+            File.WriteAllText(sysIniFile.Replace("\", "/"), "[System]" & vbCrLf & "LocalListenPort=" & Port & vbCrLf & "RootPath=" & Root & vbCrLf & more)
         End If
     End Sub
+
+    ''' <summary>A finished recording: its row, its raw halves and, when wav, its WAV (of sound from ffmpeg when sound).</summary>
+    Function Recording(ByVal mac As String, ByVal channel As Integer, ByVal start As Date, Optional ByVal number As String = "0912345678", Optional ByVal remote As String = "0223456789", Optional ByVal originator As Integer = 0, Optional ByVal wav As Boolean = True) As String
+        Dim name As String = Format(start, "yyyyMMddHHmmss") & "-" & number
+        Using c = Db(), cmd As New SQLiteCommand("insert into mr_channel_recorder values (@m, @c, 1, @n, @r, @s, @e, @f, @o, 0)", c)
+            cmd.Parameters.AddWithValue("@m", mac)
+            cmd.Parameters.AddWithValue("@c", channel)
+            cmd.Parameters.AddWithValue("@n", number)
+            cmd.Parameters.AddWithValue("@r", remote)
+            cmd.Parameters.AddWithValue("@s", Format(start, "yyyy/MM/dd HH:mm:ss"))
+            cmd.Parameters.AddWithValue("@e", Format(start.AddSeconds(3), "yyyy/MM/dd HH:mm:ss"))
+            cmd.Parameters.AddWithValue("@f", name)
+            cmd.Parameters.AddWithValue("@o", originator)
+            cmd.ExecuteNonQuery()
+        End Using
+        Dim raw As String = Path.Combine(Root, "RawData", mac, CStr(channel))
+        Directory.CreateDirectory(raw)
+        File.WriteAllBytes(Path.Combine(raw, name & "-TX.raw"), Enumerable.Repeat(CByte(&HFF), 8000).ToArray())
+        File.WriteAllBytes(Path.Combine(raw, name & "-RX.raw"), Enumerable.Repeat(CByte(&H7F), 8000).ToArray())
+        If wav Then
+            Directory.CreateDirectory(Path.Combine(Root, "WavData", mac, CStr(channel)))
+            File.WriteAllBytes(WavOf(mac, channel, name), New Byte(16043) {})
+        End If
+        Return name
+    End Function
+
+    Function WavOf(ByVal mac As String, ByVal channel As Integer, ByVal name As String) As String
+        Return Path.Combine(Root, "WavData", mac, CStr(channel), name & ".wav")
+    End Function
+
+    Function RawOf(ByVal mac As String, ByVal channel As Integer, ByVal name As String, ByVal side As String) As String
+        Return Path.Combine(Root, "RawData", mac, CStr(channel), name & "-" & side & ".raw")
+    End Function
 
     ''' <summary>Whether a UDP port of this machine is listened on (Linux's /proc/net/udp).</summary>
     Function Bound(ByVal port As Integer) As Boolean
