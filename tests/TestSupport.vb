@@ -189,6 +189,62 @@ Module App
         Return Path.Combine(Root, "RawData", mac, CStr(channel), name & "-" & side & ".raw")
     End Function
 
+    Public Const Mac As String = "000362A1B2C3"
+    Private soundFile As String
+
+    Sub Register(Optional ByVal mac As String = App.Mac)
+        Sql("insert into mr_fenrira_equipment values ('" & mac & "', '0912345678', 'Taipei')")
+    End Sub
+
+    ''' <summary>One second of 440 Hz as raw µ-law, made by ffmpeg.</summary>
+    Function Sound() As String
+        If soundFile Is Nothing Then
+            soundFile = Path.Combine(Path.GetTempPath(), "zalronor-test-440.ul")
+            Process.Start(New ProcessStartInfo("ffmpeg", "-nostdin -loglevel error -y -f lavfi -i sine=frequency=440:duration=1 -ar 8000 -ac 1 -f mulaw " & soundFile) With {.UseShellExecute = False}).WaitForExit()
+        End If
+        Return soundFile
+    End Function
+
+    Sub Send(ByVal packet() As Byte)
+        Using udp As New Net.Sockets.UdpClient()
+            udp.Send(packet, packet.Length, "127.0.0.1", Port)
+        End Using
+    End Sub
+
+    ''' <summary>A device's start (1) or stop (0) command.</summary>
+    Sub Command(ByVal channel As Integer, ByVal cmd As Byte, Optional ByVal number As String = "0912345678", Optional ByVal mac As String = App.Mac)
+        Send(FenriraDevice.Device.CommandPacket(FenriraDevice.Device.MacValue(mac), CUShort(channel), cmd, 0, 7, number, "0223456789"))
+        Ui.Pump(300)
+    End Sub
+
+    ''' <summary>Frames of the sound, on both directions, as µ-law.</summary>
+    Sub Audio(ByVal channel As Integer, ByVal frames As Integer)
+        Dim sound() As Byte = File.ReadAllBytes(App.Sound())
+        For i As Integer = 0 To frames - 1
+            For direction As Byte = 0 To 1
+                Send(FenriraDevice.Device.AudioPacket(FenriraDevice.Device.MacValue(Mac), CUShort(channel), direction, 0, CUShort(i), 1, sound, i * 160))
+            Next
+            Threading.Thread.Sleep(2)
+        Next
+        Ui.Pump(300)
+    End Sub
+
+    ''' <summary>A whole call on a channel: start, frames of sound, stop.</summary>
+    Sub [Call](ByVal channel As Integer, Optional ByVal frames As Integer = 50)
+        Command(channel, 1)
+        Audio(channel, frames)
+        Command(channel, 0)
+    End Sub
+
+    Function Row(ByVal frm As mainFrm, ByVal channel As Integer) As ListViewItem
+        Return frm.OnLineListView.Items.Cast(Of ListViewItem).FirstOrDefault(Function(i) i.Text = Mac & ":" & channel)
+    End Function
+
+    Sub Choose(ByVal lv As ListView, ByVal item As ListViewItem)
+        item.Selected = True
+        lv.FocusedItem = item
+    End Sub
+
     ''' <summary>Whether a UDP port of this machine is listened on (Linux's /proc/net/udp).</summary>
     Function Bound(ByVal port As Integer) As Boolean
         Return File.ReadAllLines("/proc/net/udp").Skip(1).Any(Function(l) l.Split({" "c}, StringSplitOptions.RemoveEmptyEntries)(1).EndsWith(":" & port.ToString("X4")))
@@ -202,8 +258,9 @@ Module App
         Return frm
     End Function
 
-    Function Unlocked() As mainFrm
+    Function Unlocked(Optional ByVal registered As Boolean = False) As mainFrm
         Fresh()
+        If registered Then Register()
         Dim frm As mainFrm = Start()
         Ui.Run(Sub() frm.LockBtn.PerformClick(), Ui.Login("admin", "admin"))
         Return frm
