@@ -70,6 +70,25 @@ Module Ui
         Return If(fld Is Nothing, f.Text, CStr(fld.GetValue(f)))
     End Function
 
+    ''' <summary>A click on a control with the mouse, as its MouseClick handlers get it.</summary>
+    Sub Click(ByVal c As Control)
+        GetType(Control).GetMethod("OnMouseClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(c, {New MouseEventArgs(MouseButtons.Left, 1, 5, 5, 0)})
+    End Sub
+
+    Sub ColumnClick(ByVal lv As ListView, ByVal column As Integer)
+        GetType(ListView).GetMethod("OnColumnClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(lv, {New ColumnClickEventArgs(column)})
+    End Sub
+
+    ''' <summary>Answers a save dialog with a file's path.</summary>
+    Function SaveAs(ByVal file As String) As Action(Of Form)
+        Return Sub(f)
+                   Dim dlg As Object = f.GetType().GetField("owner", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f)
+                   Dim field = Function(name As String) GetType(FileDialog).GetField(name, BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(dlg)
+                   CType(field("fileNameComboBox"), ComboBox).Text = file
+                   CType(field("openSaveButton"), Button).PerformClick()
+               End Sub
+    End Function
+
     ''' <summary>Answers a message box, noting its message.</summary>
     Function Answer(ByVal result As DialogResult) As Action(Of Form)
         Return Sub(f)
@@ -147,6 +166,7 @@ Module App
     Sub Fresh(Optional ByVal withSettings As Boolean = True, Optional ByVal more As String = "")
         Sql("delete from mr_fenrira_equipment")
         Sql("delete from mr_channel_recorder")
+        If Root IsNot Nothing AndAlso Directory.Exists(Root) Then Directory.Delete(Root, True)
         Root = Path.Combine(Path.GetTempPath(), "zalronor-test-" & Guid.NewGuid().ToString("N"))
         Directory.CreateDirectory(Root)
         File.Delete(sysIniFile.Replace("\", "/"))
@@ -170,12 +190,14 @@ Module App
             cmd.Parameters.AddWithValue("@o", originator)
             cmd.ExecuteNonQuery()
         End Using
+        ' The folders that the program made when the call came in, and its log's.
         Dim raw As String = Path.Combine(Root, "RawData", mac, CStr(channel))
         Directory.CreateDirectory(raw)
+        Directory.CreateDirectory(Path.Combine(Root, "WavData", mac, CStr(channel)))
+        Directory.CreateDirectory(Path.Combine(Root, "Log"))
         File.WriteAllBytes(Path.Combine(raw, name & "-TX.raw"), Enumerable.Repeat(CByte(&HFF), 8000).ToArray())
         File.WriteAllBytes(Path.Combine(raw, name & "-RX.raw"), Enumerable.Repeat(CByte(&H7F), 8000).ToArray())
         If wav Then
-            Directory.CreateDirectory(Path.Combine(Root, "WavData", mac, CStr(channel)))
             File.WriteAllBytes(WavOf(mac, channel, name), New Byte(16043) {})
         End If
         Return name
@@ -235,6 +257,19 @@ Module App
         Audio(channel, frames)
         Command(channel, 0)
     End Sub
+
+    ''' <summary>The folder that the Explorer stand-in was asked to open while act ran.</summary>
+    Function Explorer(ByVal act As Action) As String
+        Dim log As String = Path.Combine(Root, "explorer.log")
+        Environment.SetEnvironmentVariable("ZALRONOR_EXPLORER_LOG", log)
+        act()
+        Ui.WaitFor(Function() File.Exists(log))
+        Environment.SetEnvironmentVariable("ZALRONOR_EXPLORER_LOG", Nothing)
+        For Each p In Process.GetProcessesByName("xmessage")
+            p.Kill()
+        Next
+        Return File.ReadAllText(log).Trim()
+    End Function
 
     Function Row(ByVal frm As mainFrm, ByVal channel As Integer) As ListViewItem
         Return frm.OnLineListView.Items.Cast(Of ListViewItem).FirstOrDefault(Function(i) i.Text = Mac & ":" & channel)
