@@ -71,6 +71,7 @@ Public Class RecordingTests
         Dim frm As mainFrm = App.Start()
         App.Command(1, 1, "111")
         App.Audio(1, 10)
+        Ui.Pump(1000)
         App.Command(1, 1, "222")
         Assert.AreEqual(1, frm.OnLineListView.Items.Count)
         StringAssert.EndsWith("-222", App.Row(frm, 1).SubItems(5).Text)

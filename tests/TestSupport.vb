@@ -75,6 +75,10 @@ Module Ui
         GetType(Control).GetMethod("OnMouseClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(c, {New MouseEventArgs(MouseButtons.Left, 1, 5, 5, 0)})
     End Sub
 
+    Sub KeyPress(ByVal c As Control, ByVal key As Char)
+        GetType(Control).GetMethod("OnKeyPress", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(c, {New KeyPressEventArgs(key)})
+    End Sub
+
     Sub ColumnClick(ByVal lv As ListView, ByVal column As Integer)
         GetType(ListView).GetMethod("OnColumnClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(lv, {New ColumnClickEventArgs(column)})
     End Sub
@@ -306,7 +310,10 @@ Module App
         If Global.ZalroNor.My.MyProject.Forms.m_mainFrm Is Nothing Then Exit Sub
         Dim frm As mainFrm = Global.ZalroNor.My.MyProject.Forms.mainFrm
         GetType(mainFrm).GetMethod("ZalroNorClose", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(frm, Nothing)
-        frm.Dispose()
+        ' The next test gets new windows, as a new start of the program does.
+        For Each fld In Global.ZalroNor.My.MyProject.Forms.GetType().GetFields().Where(Function(x) x.Name.StartsWith("m_"))
+            If fld.GetValue(Global.ZalroNor.My.MyProject.Forms) IsNot Nothing Then CType(fld.GetValue(Global.ZalroNor.My.MyProject.Forms), Form).Dispose()
+        Next
         Ui.Pump(200)
     End Sub
 End Module
