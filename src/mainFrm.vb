@@ -198,6 +198,9 @@ Public Class mainFrm
         If My.Computer.FileSystem.DirectoryExists(Sys_WavFileDir) = False Then
             My.Computer.FileSystem.CreateDirectory(Sys_WavFileDir)
         End If
+        If My.Computer.FileSystem.DirectoryExists(Sys_LogFileDir) = False Then
+            My.Computer.FileSystem.CreateDirectory(Sys_LogFileDir)
+        End If
 
         ToolStripStatusLabel1.Text = ""
         ToolStripStatusLabel2.Text = ""

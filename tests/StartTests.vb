@@ -17,6 +17,7 @@ Public Class StartTests
         StringAssert.EndsWith("(資料庫已連線)", frm.Text)
         Assert.AreEqual("解除鎖定", frm.LockBtn.Text)
         Assert.IsFalse(frm.MenuStrip1.Enabled)
+        Assert.IsTrue({"RawData", "WavData", "Log"}.All(Function(d) Directory.Exists(Path.Combine(App.Root, d))))
         Dim ini As New Inifile(sysIniFile)
         Assert.AreEqual(App.Root, ini.ReadValue("SYSTEM", "rootpath"))
         Assert.AreEqual(CStr(App.Port), ini.ReadValue("System", "LocalListenPort"))
