@@ -848,16 +848,15 @@ Public Class mainFrm
 
                 If Sys_Delete_Chk3 And My.Computer.FileSystem.FileExists(wavFilePath) Then
                     My.Computer.FileSystem.DeleteFile(wavFilePath)
-                    GeneralService.MR_WiteMessageTxt("已刪除-" + strErrMsg + ".wav")
-                End If
-                If Sys_Delete_Chk2 Then
-                    GeneralService.MR_WiteMessageTxt("已刪除-" + strErrMsg + "-RX.raw / -TX.raw")
                 End If
                 If Sys_Delete_Chk2 And My.Computer.FileSystem.FileExists(allRawRoot + "-RX.raw") Then
                     My.Computer.FileSystem.DeleteFile(allRawRoot + "-RX.raw")
                 End If
                 If Sys_Delete_Chk2 And My.Computer.FileSystem.FileExists(allRawRoot + "-TX.raw") Then
                     My.Computer.FileSystem.DeleteFile(allRawRoot + "-TX.raw")
+                End If
+                If Sys_Delete_Chk2 Or Sys_Delete_Chk3 Then
+                    GeneralService.MR_WiteMessageTxt("已刪除-" + strErrMsg)
                 End If
             End While
             sqlRead.Close()
