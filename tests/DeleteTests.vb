@@ -1,9 +1,6 @@
 <TestFixture>
 Public Class DeleteTests
-    <TearDown>
-    Public Sub Done()
-        App.Stop()
-    End Sub
+    Inherits ProgramTest
 
     Private Function Tick(ByVal settings As String) As String()
         App.Fresh(more:="DeleteDay=30" & vbCrLf & settings)

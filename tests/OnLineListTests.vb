@@ -1,16 +1,6 @@
 <TestFixture>
 Public Class OnLineListTests
-    Private frm As mainFrm
-
-    <SetUp>
-    Public Sub Unlocked()
-        frm = App.Unlocked(registered:=True)
-    End Sub
-
-    <TearDown>
-    Public Sub Done()
-        App.Stop()
-    End Sub
+    Inherits UnlockedTest
 
     Private Function Converted(ByVal name As String) As Boolean
         Return File.ReadAllText(Path.Combine(App.Root, "Log", "Log" & Format(Now, "yyyyMMdd") & ".txt")).Contains("Convert file " & name & ".wav - OK")

@@ -1,16 +1,6 @@
 <TestFixture>
 Public Class RecordInfoTests
-    Private frm As mainFrm
-
-    <SetUp>
-    Public Sub Unlocked()
-        frm = App.Unlocked(registered:=True)
-    End Sub
-
-    <TearDown>
-    Public Sub Done()
-        App.Stop()
-    End Sub
+    Inherits UnlockedTest
 
     ''' <summary>Opens 錄音管理 on the device; body works in it, answers answer what it brings up.</summary>
     Private Sub Manage(ByVal body As Action(Of FenriraRecordInfoFrm), ByVal ParamArray answers() As Action(Of Form))

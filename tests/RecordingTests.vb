@@ -1,14 +1,11 @@
 <TestFixture>
 Public Class RecordingTests
+    Inherits ProgramTest
+
     <SetUp>
     Public Sub Registered()
         App.Fresh()
         App.Register()
-    End Sub
-
-    <TearDown>
-    Public Sub Done()
-        App.Stop()
     End Sub
 
     ''' <summary>The 16-bit samples of a WAV file's data chunk.</summary>

@@ -24,7 +24,7 @@ Module Runner
                     Using New NUnit.Framework.Internal.TestExecutionContext.IsolatedContext()
                     Try
                         Ui.Reset()
-                        For Each s In t.GetMethods().Where(Function(x) x.GetCustomAttributes(GetType(SetUpAttribute), False).Length > 0)
+                        For Each s In t.GetMethods().Where(Function(x) x.GetCustomAttributes(GetType(SetUpAttribute), False).Length > 0).OrderBy(Function(x) x.DeclaringType Is t)
                             s.Invoke(fixture, Nothing)
                         Next
                         m.Invoke(fixture, Nothing)

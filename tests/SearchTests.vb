@@ -2,17 +2,11 @@ Imports System.Drawing.Printing
 
 <TestFixture>
 Public Class SearchTests
-    Private frm As mainFrm
+    Inherits UnlockedTest
 
     <SetUp>
-    Public Sub Unlocked()
-        frm = App.Unlocked(registered:=True)
+    Public Sub SecondDevice()
         App.Register("000362000009")
-    End Sub
-
-    <TearDown>
-    Public Sub Done()
-        App.Stop()
     End Sub
 
     ''' <summary>Opens 查詢; body works in it, answers answer what it brings up; 離開 closes it.</summary>

@@ -1,9 +1,6 @@
 <TestFixture>
 Public Class SettingsTests
-    <TearDown>
-    Public Sub Done()
-        App.Stop()
-    End Sub
+    Inherits ProgramTest
 
     Public Shared Sub FirstStartCancelled()
         App.Fresh(withSettings:=False)

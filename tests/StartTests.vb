@@ -1,9 +1,6 @@
 <TestFixture>
 Public Class StartTests
-    <TearDown>
-    Public Sub Done()
-        App.Stop()
-    End Sub
+    Inherits ProgramTest
 
     <Test>
     Public Sub FirstStartAsksForSettingsThenOpensLockedAndConnected()

@@ -317,3 +317,22 @@ Module App
         Ui.Pump(200)
     End Sub
 End Module
+
+''' <summary>A test of the program: each one ends its main window.</summary>
+Public MustInherit Class ProgramTest
+    <TearDown>
+    Public Sub Done()
+        App.Stop()
+    End Sub
+End Class
+
+''' <summary>A test that starts from the main window unlocked, with the device 000362A1B2C3 registered.</summary>
+Public MustInherit Class UnlockedTest
+    Inherits ProgramTest
+    Protected frm As mainFrm
+
+    <SetUp>
+    Public Sub Unlocked()
+        frm = App.Unlocked(registered:=True)
+    End Sub
+End Class
