@@ -493,6 +493,10 @@ Public Class mainFrm
         Dim newItem As ListViewItem
         Dim ChannelToken As ChannelStateTag
 
+        If InvokeRequired Then
+            BeginInvoke(New Action(Of Object)(AddressOf ShowListViewOnLine), token)
+            Exit Sub
+        End If
         ChannelToken = token
         lvItem = Me.OnLineListView.FindItemWithText(ChannelToken.MacStr + ":" + CStr(ChannelToken.Channel))
         If Not IsNothing(lvItem) Then
@@ -748,6 +752,10 @@ Public Class mainFrm
 
     Sub DisplayShowMessage(ByVal message As String)
 
+        If InvokeRequired Then
+            BeginInvoke(New Action(Of String)(AddressOf DisplayShowMessage), message)
+            Exit Sub
+        End If
         ShowMessageTxt.AppendText(Format(Now, "yyyy/MM/dd HH:mm:ss") + " -> " + message + vbNewLine)
 
     End Sub

@@ -68,4 +68,31 @@ Public Class OnLineListTests
         frm.DisplayMsgBtn.PerformClick()
         Assert.IsFalse(frm.ShowMessageTxt.Visible)
     End Sub
+
+    <Test>
+    Public Sub CallsAtOnceWithTheMessagesShownEndAsStopAndTheWindowGoesOnAnswering()
+        frm.DisplayMsgBtn.PerformClick()
+        Dim n As Integer = 20
+        ' Channels 11 to 30: no row's text begins another's.
+        Dim devices = Enumerable.Range(11, n).Select(Function(ch) Process.Start(New ProcessStartInfo("mono", "FenriraDevice.exe 127.0.0.1 " & App.Port & " " & App.Mac & " " & ch & " 09 02 " & App.Sound()) With {.UseShellExecute = False})).ToList()
+        ' A frozen window never answers again: a thread of the test's own ends the run then.
+        Dim beat As Date = Now
+        Dim watch As New Threading.Thread(Sub()
+                                              Do While (Now - beat).TotalSeconds < 10
+                                                  Threading.Thread.Sleep(500)
+                                              Loop
+                                              Console.WriteLine("FAIL OnLineListTests.CallsAtOnceWithTheMessagesShownEndAsStopAndTheWindowGoesOnAnswering: the main window froze")
+                                              Process.GetCurrentProcess().Kill()
+                                          End Sub) With {.IsBackground = True}
+        watch.Start()
+        ' The UI thread waits in the message loop all the time, as the program's does.
+        Dim until As Date = Now.AddMinutes(2)
+        Do Until devices.All(Function(d) d.HasExited) AndAlso frm.ShowMessageTxt.Text.Split({".wav - OK"}, StringSplitOptions.None).Length > n OrElse Now > until
+            Application.DoEvents()
+            beat = Now
+        Loop
+        beat = Date.MaxValue
+        Assert.AreEqual(n, frm.OnLineListView.Items.Cast(Of ListViewItem).Count(Function(i) i.SubItems(6).Text = "Stop"))
+        Assert.AreEqual(n, App.Scalar("select count(*) from mr_channel_recorder where StopTime > StartTime"))
+    End Sub
 End Class
