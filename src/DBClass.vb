@@ -13,7 +13,7 @@ Public Class DBClass
         If IsNothing(SQLConnection) Then Exit Sub
         If SQLConnection.State <> ConnectionState.Closed Then
             SQLConnection.Close()
-            SQLConnection = Nothing
+            SQLConnection = New System.Data.SQLite.SQLiteConnection
         End If
 
     End Sub
@@ -59,7 +59,7 @@ Public Class DBClass
         Catch SQLException As Exception
             GeneralService.MR_WiteMessageTxt("SQLConnect-" + SQLException.Message)
             SQLConnection.Close()
-            SQLConnection = Nothing
+            SQLConnection = New System.Data.SQLite.SQLiteConnection
 
         End Try
 
@@ -131,6 +131,7 @@ Public Class DBClass
 
         SQLCmdString = "select " + PrimaryKey + " from " + TableName + " where " + PrimaryKey + "='" + Replace(PrimaryValue, "'", "''") + "'"
         datareader1 = DBHandle.SQLQueryCommand(SQLCmdString)
+        If IsNothing(datareader1) Then Return retValue
 
         If datareader1.HasRows = True Then
             retValue = True

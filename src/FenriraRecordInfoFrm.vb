@@ -41,10 +41,10 @@ Public Class FenriraRecordInfoFrm
 
                 End While
             End If
-            equipmentReader.Close()
+            If IsNothing(equipmentReader) = False Then equipmentReader.Close()
         Catch ex As Exception
             GeneralService.MR_WiteMessageTxt(ex.Message)
-            equipmentReader.Close()
+            If IsNothing(equipmentReader) = False Then equipmentReader.Close()
         End Try
     End Sub
 

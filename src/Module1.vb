@@ -306,10 +306,10 @@ Module Module1
 
             txFile = rawFile & "-TX.raw"
             rxFile = rawFile & "-RX.raw"
-            ' These temporary names are fixed and shared by every call, so two conversions must
-            ' not run at the same time or they overwrite each other's files.
-            txWavFile = Sys_RawDataDir & "\tmpTx.wav"
-            rxWavFile = Sys_RawDataDir & "\tmpRx.wav"
+            ' Each recording's temporary files lie beside its raw halves, so conversions of two
+            ' recordings at the same time keep apart.
+            txWavFile = rawFile & "-TX.wav"
+            rxWavFile = rawFile & "-RX.wav"
 
             ' -1 comes from GetCodecTypeValue for unknown text. In that case nothing is deleted or
             ' converted.

@@ -7,7 +7,7 @@ Public Class PlayerCtrlFrm
         Loop
         AxWindowsMediaPlayer1.close()
 
-        My.Computer.FileSystem.DeleteFile(PlayWavFile.Text)
+        If PlayWavFile.Text <> "" Then My.Computer.FileSystem.DeleteFile(PlayWavFile.Text)
     End Sub
 
     Private Sub PlayerCtrlFrm_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
@@ -22,8 +22,11 @@ Public Class PlayerCtrlFrm
         ' The copy's name is the current seconds plus the original name, so 07 and rec.wav give
         ' 07rec.wav.
         Dim file As String = Sys_LogFileDir + "/" + Format(Now, "ss") + My.Computer.FileSystem.GetName(PlayWavFile.Text)
-        FileCopy(PlayWavFile.Text, file)
-        ' FormClosed deletes this path, so from here on it must name the copy.
+        Dim wavFile As String = PlayWavFile.Text
+        ' FormClosed deletes this path, so it must never name the original: empty until the copy
+        ' is made, then the copy.
+        PlayWavFile.Text = ""
+        FileCopy(wavFile, file)
         PlayWavFile.Text = file
         AxWindowsMediaPlayer1.URL = PlayWavFile.Text
     End Sub

@@ -108,6 +108,10 @@ Public Class SystemSetFrm
         If ListenPortTxt.TextLength = 0 Then
             ListenPortTxt.Text = 5555
         End If
+        If Not IsNumeric(ListenPortTxt.Text) Or Val(ListenPortTxt.Text) < 1 Or Val(ListenPortTxt.Text) > 65535 Then
+            MsgBox("接收埠須為 1 ~ 65535 的數字", MsgBoxStyle.Information, "訊息")
+            Exit Sub
+        End If
 
         Sys_ListenPort = CInt(ListenPortTxt.Text)
         Sys_RootDir = RootPathTxt.Text

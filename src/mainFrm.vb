@@ -13,7 +13,7 @@ Public Class mainFrm
 
     Dim ConverThread As System.Threading.Thread
 
-    Dim ConverQueue As New Queue(64)
+    Dim ConverQueue As Queue = Queue.Synchronized(New Queue(64))
 
     Dim ServerString As String
 
@@ -118,6 +118,7 @@ Public Class mainFrm
             strAccount = UserName
             strPassword = Password
             strDbName = Sys_DB_DbName
+            If Not IsNothing(DBHandle) Then DBHandle.Close()
             DBHandle = New DBClass
             DBHandle.SQLConnect(strHostIP, strAccount, strPassword, strDbName)
             If (DBHandle.getSqlConnectState) Then
@@ -302,132 +303,136 @@ Public Class mainFrm
             ep = New IPEndPoint(IPAddress.Any, Sys_ListenPort)
             While (True)
                 rev = ListenerRtp.Receive(ep)
-                cmd_token.Signature = BinaryArrayReadWrite.BinaryDataReader.UShortValue(rev, 0)
-                cmd_token.Channel = BinaryArrayReadWrite.BinaryDataReader.UShortValue(rev, 2)
-                cmd_token.Mac = BinaryArrayReadWrite.BinaryDataReader.UIntegerValue(rev, 4)
-                If (cmd_token.Channel = Nothing Or cmd_token.Mac = Nothing) Then
-                    Continue While
-                End If
-                idx = GeneralService.GetFenriraEquipmentIndxeByMac(cmd_token.Mac)
-                If (idx = -1) Then
-                    Continue While
-                End If
-                If (cmd_token.Channel > 100) Then
-                    Continue While
-                End If
-                token = FenriraEquipToken(idx).ChannelState(cmd_token.Channel)
-                If (cmd_token.Signature = 21059) Then
-                    cmd_token.Command = BinaryArrayReadWrite.BinaryDataReader.ByteValue(rev, 8)
-                    cmd_token.Originator = BinaryArrayReadWrite.BinaryDataReader.ByteValue(rev, 9)
-                    cmd_token.RemoteChannel = BinaryArrayReadWrite.BinaryDataReader.UShortValue(rev, 10)
-                    cmd_token.RecordSideNumber = BinaryArrayReadWrite.BinaryDataReader.StringValue(rev, 12, 20)
-                    cmd_token.RemoteSideNumber = BinaryArrayReadWrite.BinaryDataReader.StringValue(rev, 32, 20)
-
-                    If (cmd_token.Command = 1) Then
-                        If (token.available) Then
-                            token.available = False
-                            token.StopTime = Format(Now, "yyyy/MM/dd HH:mm:ss")
-                            token.RecordStatus = 0
-                            token.RecordStatusKey = Sys_Status_Stop_Key
-                            ShowListViewOnLine(token)
-                            SaveZalroNorToMySql(0, token)
-
-                            ConverQueue.Enqueue(token)
-
-                        End If
-                        token.MacStr = Sys_RALNOMEX_MAC & Hex(cmd_token.Mac)
-                        token.Channel = cmd_token.Channel
-                        token.Originator = cmd_token.Originator
-
-                        token.SavePath = Sys_WavFileDir + "/" + token.MacStr + "/" + CStr(token.Channel)
-                        If My.Computer.FileSystem.DirectoryExists(token.SavePath) = False Then
-                            My.Computer.FileSystem.CreateDirectory(token.SavePath)
-                        End If
-
-                        token.SavePath = Sys_RawDataDir + "/" + token.MacStr + "/" + CStr(token.Channel)
-                        If My.Computer.FileSystem.DirectoryExists(token.SavePath) = False Then
-                            My.Computer.FileSystem.CreateDirectory(token.SavePath)
-                        End If
-
-                        token.RemoteChannel = cmd_token.RemoteChannel
-                        token.RecordSideNumber = cmd_token.RecordSideNumber
-                        token.RemoteSideNumber = cmd_token.RemoteSideNumber
-                        token.StartTime = Format(Now, "yyyy/MM/dd HH:mm:ss")
-                        token.StopTime = ""
-                        token.RecordFileName = Format(Now, "yyyyMMddHHmmss") + "-" + FileNamePart(token.RecordSideNumber)
-                        token.PackageIdx = 0
-                        token.CodecType = -1
-                        token.AliveCheck = 0
-                        token.SaveTxCnt = 0
-                        token.SaveRxCnt = 0
-                        ReDim token.SaveTxBuff(1024)
-                        ReDim token.SaveRxBuff(1024)
-                        token.RecordStatus = 1
-                        token.RecordStatusKey = Sys_Status_Recording_Key
-                        ShowListViewOnLine(token)
-                        SaveZalroNorToMySql(1, token)
-                        token.available = True
-                    ElseIf (cmd_token.Command = 0) Then
-                        If (token.available) Then
-                            token.available = False
-                            token.StopTime = Format(Now, "yyyy/MM/dd HH:mm:ss")
-                            token.RecordStatus = 0
-                            token.RecordStatusKey = Sys_Status_Stop_Key
-                            ShowListViewOnLine(token)
-                            SaveZalroNorToMySql(0, token)
-                            ConverQueue.Enqueue(token)
-                        End If
-                    End If
-                    FenriraEquipToken(idx).ChannelState(cmd_token.Channel) = token
-                Else
-                    If (token.available = False) Then
+                Try
+                    cmd_token.Signature = BinaryArrayReadWrite.BinaryDataReader.UShortValue(rev, 0)
+                    cmd_token.Channel = BinaryArrayReadWrite.BinaryDataReader.UShortValue(rev, 2)
+                    cmd_token.Mac = BinaryArrayReadWrite.BinaryDataReader.UIntegerValue(rev, 4)
+                    If (cmd_token.Channel = Nothing Or cmd_token.Mac = Nothing) Then
                         Continue While
                     End If
-                    If (cmd_token.Signature = 21074) Then
-                        rtp_token.Direction = BinaryArrayReadWrite.BinaryDataReader.ByteValue(rev, 8)
-                        rtp_token.CodecType = BinaryArrayReadWrite.BinaryDataReader.ByteValue(rev, 9)
-                        rtp_token.RtpHeader.version = BinaryArrayReadWrite.BinaryDataReader.ByteValue(rev, 12)
-                        rtp_token.RtpHeader.payloadtype = BinaryArrayReadWrite.BinaryDataReader.ByteValue(rev, 13)
-                        rtp_token.RtpHeader.seqno = BinaryArrayReadWrite.BinaryDataReader.UShortValue(rev, 14)
-                        rtp_token.RtpHeader.tstamp = BinaryArrayReadWrite.BinaryDataReader.UIntegerValue(rev, 16)
-                        rtp_token.RtpHeader.ssrc = BinaryArrayReadWrite.BinaryDataReader.UIntegerValue(rev, 20)
+                    idx = GeneralService.GetFenriraEquipmentIndxeByMac(cmd_token.Mac)
+                    If (idx = -1) Then
+                        Continue While
+                    End If
+                    If (cmd_token.Channel > 100) Then
+                        Continue While
+                    End If
+                    token = FenriraEquipToken(idx).ChannelState(cmd_token.Channel)
+                    If (cmd_token.Signature = 21059) Then
+                        cmd_token.Command = BinaryArrayReadWrite.BinaryDataReader.ByteValue(rev, 8)
+                        cmd_token.Originator = BinaryArrayReadWrite.BinaryDataReader.ByteValue(rev, 9)
+                        cmd_token.RemoteChannel = BinaryArrayReadWrite.BinaryDataReader.UShortValue(rev, 10)
+                        cmd_token.RecordSideNumber = BinaryArrayReadWrite.BinaryDataReader.StringValue(rev, 12, 20)
+                        cmd_token.RemoteSideNumber = BinaryArrayReadWrite.BinaryDataReader.StringValue(rev, 32, 20)
 
-                        token.PackageIdx = token.PackageIdx + 1
-
-                        If (rtp_token.RtpHeader.version = 128 And (rtp_token.RtpHeader.payloadtype = 0 Or rtp_token.RtpHeader.payloadtype = 8 Or rtp_token.RtpHeader.payloadtype = 18 Or rtp_token.RtpHeader.payloadtype = 4)) Then
-                            If (token.CodecType = -1) Then
-                                token.CodecType = rtp_token.RtpHeader.payloadtype
+                        If (cmd_token.Command = 1) Then
+                            If (token.available) Then
+                                token.available = False
+                                token.StopTime = Format(Now, "yyyy/MM/dd HH:mm:ss")
+                                token.RecordStatus = 0
+                                token.RecordStatusKey = Sys_Status_Stop_Key
                                 ShowListViewOnLine(token)
-                            End If
-                            token.AliveCheck = 0
-                            token.FileNameTx = token.RecordFileName + "-TX.raw"
-                            token.FileNameRx = token.RecordFileName + "-RX.raw"
-                            If (rtp_token.Direction = 0) Then
-                                Array.Copy(rev, 24, token.SaveTxBuff, token.SaveTxCnt, rev.Length - 24)
+                                SaveZalroNorToMySql(0, token)
 
-                                token.SaveTxCnt = token.SaveTxCnt + (rev.Length - 24)
-                                If (token.SaveTxCnt >= SaveBoundCnt) Then
-                                    token.FsTx = New System.IO.FileStream(token.SavePath + "/" + token.FileNameTx, System.IO.FileMode.Append)
-                                    token.FsTx.Write(token.SaveTxBuff, 0, token.SaveTxCnt)
-                                    token.FsTx.Flush()
-                                    token.FsTx.Close()
-                                    token.SaveTxCnt = 0
-                                End If
-                            ElseIf (rtp_token.Direction = 1) Then
-                                Array.Copy(rev, 24, token.SaveRxBuff, token.SaveRxCnt, rev.Length - 24)
-                                token.SaveRxCnt = token.SaveRxCnt + (rev.Length - 24)
-                                If (token.SaveRxCnt >= SaveBoundCnt) Then
-                                    token.FsRx = New System.IO.FileStream(token.SavePath + "/" + token.FileNameRx, System.IO.FileMode.Append)
-                                    token.FsRx.Write(token.SaveRxBuff, 0, token.SaveRxCnt)
-                                    token.FsRx.Flush()
-                                    token.FsRx.Close()
-                                    token.SaveRxCnt = 0
-                                End If
+                                ConverQueue.Enqueue(token)
+
+                            End If
+                            token.MacStr = Sys_RALNOMEX_MAC & Hex(cmd_token.Mac)
+                            token.Channel = cmd_token.Channel
+                            token.Originator = cmd_token.Originator
+
+                            token.SavePath = Sys_WavFileDir + "/" + token.MacStr + "/" + CStr(token.Channel)
+                            If My.Computer.FileSystem.DirectoryExists(token.SavePath) = False Then
+                                My.Computer.FileSystem.CreateDirectory(token.SavePath)
+                            End If
+
+                            token.SavePath = Sys_RawDataDir + "/" + token.MacStr + "/" + CStr(token.Channel)
+                            If My.Computer.FileSystem.DirectoryExists(token.SavePath) = False Then
+                                My.Computer.FileSystem.CreateDirectory(token.SavePath)
+                            End If
+
+                            token.RemoteChannel = cmd_token.RemoteChannel
+                            token.RecordSideNumber = cmd_token.RecordSideNumber
+                            token.RemoteSideNumber = cmd_token.RemoteSideNumber
+                            token.StartTime = Format(Now, "yyyy/MM/dd HH:mm:ss")
+                            token.StopTime = ""
+                            token.RecordFileName = Format(Now, "yyyyMMddHHmmss") + "-" + FileNamePart(token.RecordSideNumber)
+                            token.PackageIdx = 0
+                            token.CodecType = -1
+                            token.AliveCheck = 0
+                            token.SaveTxCnt = 0
+                            token.SaveRxCnt = 0
+                            ReDim token.SaveTxBuff(1024)
+                            ReDim token.SaveRxBuff(1024)
+                            token.RecordStatus = 1
+                            token.RecordStatusKey = Sys_Status_Recording_Key
+                            ShowListViewOnLine(token)
+                            SaveZalroNorToMySql(1, token)
+                            token.available = True
+                        ElseIf (cmd_token.Command = 0) Then
+                            If (token.available) Then
+                                token.available = False
+                                token.StopTime = Format(Now, "yyyy/MM/dd HH:mm:ss")
+                                token.RecordStatus = 0
+                                token.RecordStatusKey = Sys_Status_Stop_Key
+                                ShowListViewOnLine(token)
+                                SaveZalroNorToMySql(0, token)
+                                ConverQueue.Enqueue(token)
                             End If
                         End If
                         FenriraEquipToken(idx).ChannelState(cmd_token.Channel) = token
+                    Else
+                        If (token.available = False) Then
+                            Continue While
+                        End If
+                        If (cmd_token.Signature = 21074) Then
+                            rtp_token.Direction = BinaryArrayReadWrite.BinaryDataReader.ByteValue(rev, 8)
+                            rtp_token.CodecType = BinaryArrayReadWrite.BinaryDataReader.ByteValue(rev, 9)
+                            rtp_token.RtpHeader.version = BinaryArrayReadWrite.BinaryDataReader.ByteValue(rev, 12)
+                            rtp_token.RtpHeader.payloadtype = BinaryArrayReadWrite.BinaryDataReader.ByteValue(rev, 13)
+                            rtp_token.RtpHeader.seqno = BinaryArrayReadWrite.BinaryDataReader.UShortValue(rev, 14)
+                            rtp_token.RtpHeader.tstamp = BinaryArrayReadWrite.BinaryDataReader.UIntegerValue(rev, 16)
+                            rtp_token.RtpHeader.ssrc = BinaryArrayReadWrite.BinaryDataReader.UIntegerValue(rev, 20)
+
+                            token.PackageIdx = token.PackageIdx + 1
+
+                            If (rtp_token.RtpHeader.version = 128 And (rtp_token.RtpHeader.payloadtype = 0 Or rtp_token.RtpHeader.payloadtype = 8 Or rtp_token.RtpHeader.payloadtype = 18 Or rtp_token.RtpHeader.payloadtype = 4)) Then
+                                If (token.CodecType = -1) Then
+                                    token.CodecType = rtp_token.RtpHeader.payloadtype
+                                    ShowListViewOnLine(token)
+                                End If
+                                token.AliveCheck = 0
+                                token.FileNameTx = token.RecordFileName + "-TX.raw"
+                                token.FileNameRx = token.RecordFileName + "-RX.raw"
+                                If (rtp_token.Direction = 0) Then
+                                    Array.Copy(rev, 24, token.SaveTxBuff, token.SaveTxCnt, rev.Length - 24)
+
+                                    token.SaveTxCnt = token.SaveTxCnt + (rev.Length - 24)
+                                    If (token.SaveTxCnt >= SaveBoundCnt) Then
+                                        token.FsTx = New System.IO.FileStream(token.SavePath + "/" + token.FileNameTx, System.IO.FileMode.Append)
+                                        token.FsTx.Write(token.SaveTxBuff, 0, token.SaveTxCnt)
+                                        token.FsTx.Flush()
+                                        token.FsTx.Close()
+                                        token.SaveTxCnt = 0
+                                    End If
+                                ElseIf (rtp_token.Direction = 1) Then
+                                    Array.Copy(rev, 24, token.SaveRxBuff, token.SaveRxCnt, rev.Length - 24)
+                                    token.SaveRxCnt = token.SaveRxCnt + (rev.Length - 24)
+                                    If (token.SaveRxCnt >= SaveBoundCnt) Then
+                                        token.FsRx = New System.IO.FileStream(token.SavePath + "/" + token.FileNameRx, System.IO.FileMode.Append)
+                                        token.FsRx.Write(token.SaveRxBuff, 0, token.SaveRxCnt)
+                                        token.FsRx.Flush()
+                                        token.FsRx.Close()
+                                        token.SaveRxCnt = 0
+                                    End If
+                                End If
+                            End If
+                            FenriraEquipToken(idx).ChannelState(cmd_token.Channel) = token
+                        End If
                     End If
-                End If
+                Catch ex As Exception
+                    ' A datagram that can't be handled is dropped; the listener goes on.
+                End Try
             End While
         Catch ex As Exception
 
@@ -639,6 +644,7 @@ Public Class mainFrm
                         FenriraEquipToken(EquipmentIdx).ChannelState(ChannelIdx).RecordStatusKey = Sys_Status_Timeout_Key
                         ShowListViewOnLine(FenriraEquipToken(EquipmentIdx).ChannelState(ChannelIdx))
                         SaveZalroNorToMySql(0, FenriraEquipToken(EquipmentIdx).ChannelState(ChannelIdx))
+                        ConverQueue.Enqueue(FenriraEquipToken(EquipmentIdx).ChannelState(ChannelIdx))
                     Else
                         FenriraEquipToken(EquipmentIdx).ChannelState(ChannelIdx).AliveCheck = FenriraEquipToken(EquipmentIdx).ChannelState(ChannelIdx).AliveCheck + 1
                         DisplayShowMessage(FenriraEquipToken(EquipmentIdx).ChannelState(ChannelIdx).MacStr + " " + CStr(FenriraEquipToken(EquipmentIdx).ChannelState(ChannelIdx).Channel) + " Check Alive Count = " + CStr(FenriraEquipToken(EquipmentIdx).ChannelState(ChannelIdx).AliveCheck))

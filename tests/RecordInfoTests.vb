@@ -120,6 +120,36 @@ Public Class RecordInfoTests
     End Sub
 
     <Test>
+    Public Sub PlayWithTheLogFolderGoneKeepsTheRecording()
+        Dim name As String = App.Recording(App.Mac, 1, Now.AddMinutes(-1))
+        Manage(Sub(r)
+                   Item(r, name)
+                   Directory.Delete(Path.Combine(App.Root, "Log"), True)
+                   r.播放ToolStripMenuItem.PerformClick()
+               End Sub, Sub(f) f.Close())
+        Assert.IsTrue(File.Exists(App.WavOf(App.Mac, 1, name)))
+    End Sub
+
+    <Test>
+    Public Sub WithTheDeviceTableGoneBothWindowsOpenAndRegisterSaysItFailed()
+        App.Sql("alter table mr_fenrira_equipment rename to gone")
+        Try
+            Manage(Sub(r) Assert.AreEqual(0, r.EquipmentListView.Items.Count))
+            Ui.Run(Sub() frm.設備管理ToolStripMenuItem.PerformClick(),
+                   Sub(f)
+                       Dim e As fenriraEquipSetFrm = f
+                       e.MacTxt.Text = "000362D4E5F6"
+                       e.PhoneNumberTxt.Text = "02"
+                       e.NewBtn.PerformClick()
+                       e.ExitBtn.PerformClick()
+                   End Sub, Ui.Answer(DialogResult.OK))
+            Assert.AreEqual({"新增失敗!"}, Ui.Messages)
+        Finally
+            App.Sql("alter table gone rename to mr_fenrira_equipment")
+        End Try
+    End Sub
+
+    <Test>
     Public Sub DeleteARecordingRemovesItsRowWavAndRawHalves()
         Dim gone As String = App.Recording(App.Mac, 1, Now.AddMinutes(-1))
         Dim kept As String = App.Recording(App.Mac, 1, Now.AddMinutes(-2))

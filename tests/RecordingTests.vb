@@ -53,7 +53,7 @@ Public Class RecordingTests
     End Sub
 
     <Test>
-    Public Sub PacketsOfAnUnregisteredDeviceOrChannel0AndAStopWithoutStartAreIgnored()
+    Public Sub PacketsOfAnUnregisteredDeviceOrChannel0AStopWithoutStartAndAShortDatagramAreIgnored()
         Dim frm As mainFrm = App.Start()
         App.Command(1, 1, mac:="000362000001")
         App.Command(0, 1)
@@ -61,6 +61,32 @@ Public Class RecordingTests
         Assert.AreEqual(0, frm.OnLineListView.Items.Count)
         Assert.AreEqual(0, App.Scalar("select count(*) from mr_channel_recorder"))
         Assert.IsFalse(Directory.Exists(Path.Combine(App.Root, "RawData", "000362000001")))
+        ' The listener goes on recording after a datagram too short to hold a header.
+        App.Send({&H52, &H43, 0})
+        App.Command(1, 1)
+        Assert.AreEqual("Recording...", App.Row(frm, 1).SubItems(6).Text)
+    End Sub
+
+    <Test>
+    Public Sub TwoRecordingsConvertedAtOnceEachGetTheirOwnSound()
+        App.Start()
+        Dim silent As String = App.Recording(App.Mac, 1, Now.AddMinutes(-1), wav:=False)
+        Dim sound As String = App.Recording(App.Mac, 2, Now.AddMinutes(-2), wav:=False)
+        File.Copy(App.Sound(), App.RawOf(App.Mac, 2, sound, "TX"), True)
+        Dim convert = Function(ch As Integer, name As String) New Threading.Thread(Sub() GeneralService.MR_TranslateAndMixerToWav(Sys_RawDataDir & "\" & App.Mac & "\" & ch & "\" & name, Sys_WavFileDir & "\" & App.Mac & "\" & ch & "\" & name & ".wav", 0))
+        Dim threads = {convert(1, silent), convert(2, sound)}
+        Array.ForEach(threads, Sub(t) t.Start())
+        Ui.WaitFor(Function() threads.All(Function(t) Not t.IsAlive), 20000)
+        Assert.AreEqual({True, True}, {Samples(App.WavOf(App.Mac, 1, silent)).Max() < 100, Samples(App.WavOf(App.Mac, 2, sound)).Max() > 1000})
+    End Sub
+
+    <Test>
+    Public Sub AFixedWidthStringFieldIsReadOverItsWholeWidth()
+        Dim data(21) As Byte, offset As Integer = 0, index As Integer = 0
+        BinaryArrayReadWrite.BinaryDataWriter.AppendStringValue("0912", data, offset, 20)
+        BinaryArrayReadWrite.BinaryDataWriter.AppendUShortValue(7, data, offset)
+        Assert.AreEqual("0912", BinaryArrayReadWrite.BinaryDataReader.ExtractStringValue(data, index, 20))
+        Assert.AreEqual(7, BinaryArrayReadWrite.BinaryDataReader.ExtractUShortValue(data, index))
     End Sub
 
     <Test>

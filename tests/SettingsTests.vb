@@ -23,18 +23,22 @@ Public Class SettingsTests
     End Sub
 
     <Test>
-    Public Sub DeleteDaysOutside10To1200AreRefused()
+    Public Sub DeleteDaysOutside10To1200AndAPortThatIsNoNumberAreRefused()
         App.Fresh(withSettings:=False)
         Dim frm As mainFrm = App.Start(Sub(f)
                                            Dim s As SystemSetFrm = f
                                            s.RootPathTxt.Text = App.Root
+                                           s.ListenPortTxt.Text = "55a8"
+                                           s.SaveBtn.PerformClick()
+                                           Assert.IsTrue(s.Visible)
+                                           s.ListenPortTxt.Text = CStr(App.Port)
                                            For Each days In {"9", "1201", "10"}
                                                s.DelDayTxt.Text = days
                                                s.SaveBtn.PerformClick()
                                                Assert.AreEqual(days = "10", Not s.Visible, days)
                                            Next
-                                       End Sub, Ui.Answer(DialogResult.OK), Ui.Answer(DialogResult.OK))
-        Assert.AreEqual({"刪除天數須大於10天, 小於1200天", "刪除天數須大於10天, 小於1200天"}, Ui.Messages)
+                                       End Sub, Ui.Answer(DialogResult.OK), Ui.Answer(DialogResult.OK), Ui.Answer(DialogResult.OK))
+        Assert.AreEqual({"接收埠須為 1 ~ 65535 的數字", "刪除天數須大於10天, 小於1200天", "刪除天數須大於10天, 小於1200天"}, Ui.Messages)
         Assert.AreEqual("10", New Inifile(sysIniFile).ReadValue("System", "DeleteDay"))
     End Sub
 

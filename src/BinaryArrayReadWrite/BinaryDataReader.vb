@@ -299,7 +299,6 @@ Public Class BinaryDataReader
     ) As String
 
         Dim valueSb As New System.Text.StringBuilder(128)
-        Dim counter As Integer = 0
 
         ' This clamps the field to the bytes left. An index at or past the end gives no loop and
         ' "".
@@ -308,14 +307,12 @@ Public Class BinaryDataReader
         End If
 
         For idx As Integer = index To index + length - 1
-            counter += 1
-            ' The counter counts the zero byte too. Index then moves just past the first zero, not
-            ' over the whole field. For a length of 8 and bytes 41 42 00, it moves by 3.
             If data(idx) = &H0S Then Exit For
             valueSb.Append(System.Convert.ToChar(data(idx)))
         Next
 
-        index += counter
+        ' Index moves over the whole field, zero padding included, to the next field.
+        index += length
 
         ' Trim may make the result shorter than the bytes it used.
         Return valueSb.ToString().Trim()
