@@ -260,8 +260,8 @@ Module Module1
 
         Public Shared Function GetFenriraEquipmentTokenByIndex(ByVal index As Integer) As FenriraEquipmentTag
 
-            ' Only indexes 1 to 20 are accepted, so slot 0 is never returned here.
-            If index <= 0 Or index > 20 Then
+            ' Only indexes 1 to MAX_FENRIRA_NUM are accepted, so slot 0 is never returned here.
+            If index <= 0 Or index > MAX_FENRIRA_NUM Then
                 Return Nothing
             End If
 

@@ -143,8 +143,8 @@ Public Class mainFrm
         Dim ini As Inifile = New Inifile(sysIniFile)
         Dim CntIdx As Integer
 
-        For CntIdx = 0 To 20
-            ReDim FenriraEquipToken(CntIdx).ChannelState(100)
+        For CntIdx = 0 To MAX_FENRIRA_NUM
+            ReDim FenriraEquipToken(CntIdx).ChannelState(MAX_FENRIRA_CHANNEL)
         Next
 
         Sys_ListenPort = ini.ReadValue("System", "LocalListenPort")
@@ -304,9 +304,9 @@ Public Class mainFrm
             While (True)
                 rev = ListenerRtp.Receive(ep)
                 Try
-                    cmd_token.Signature = BinaryArrayReadWrite.BinaryDataReader.UShortValue(rev, 0)
-                    cmd_token.Channel = BinaryArrayReadWrite.BinaryDataReader.UShortValue(rev, 2)
-                    cmd_token.Mac = BinaryArrayReadWrite.BinaryDataReader.UIntegerValue(rev, 4)
+                    cmd_token.Signature = BinaryArrayReadWrite.BinaryDataReader.UShortValue(rev, FENRIRA_CMD_SIGNATURE_OFFSET)
+                    cmd_token.Channel = BinaryArrayReadWrite.BinaryDataReader.UShortValue(rev, FENRIRA_CMD_CHANNEL_OFFSET)
+                    cmd_token.Mac = BinaryArrayReadWrite.BinaryDataReader.UIntegerValue(rev, FENRIRA_CMD_MAC_OFFSET)
                     If (cmd_token.Channel = Nothing Or cmd_token.Mac = Nothing) Then
                         Continue While
                     End If
@@ -314,25 +314,25 @@ Public Class mainFrm
                     If (idx = -1) Then
                         Continue While
                     End If
-                    If (cmd_token.Channel > 100) Then
+                    If (cmd_token.Channel > MAX_FENRIRA_CHANNEL) Then
                         Continue While
                     End If
                     token = FenriraEquipToken(idx).ChannelState(cmd_token.Channel)
-                    If (cmd_token.Signature = 21059) Then
-                        cmd_token.Command = BinaryArrayReadWrite.BinaryDataReader.ByteValue(rev, 8)
-                        cmd_token.Originator = BinaryArrayReadWrite.BinaryDataReader.ByteValue(rev, 9)
-                        cmd_token.RemoteChannel = BinaryArrayReadWrite.BinaryDataReader.UShortValue(rev, 10)
-                        cmd_token.RecordSideNumber = BinaryArrayReadWrite.BinaryDataReader.StringValue(rev, 12, 20)
-                        cmd_token.RemoteSideNumber = BinaryArrayReadWrite.BinaryDataReader.StringValue(rev, 32, 20)
+                    If (cmd_token.Signature = FENRIRA_CMD_SIGNATURE) Then
+                        cmd_token.Command = BinaryArrayReadWrite.BinaryDataReader.ByteValue(rev, FENRIRA_CMD_COMMAND_OFFSET)
+                        cmd_token.Originator = BinaryArrayReadWrite.BinaryDataReader.ByteValue(rev, FENRIRA_CMD_ORIGINATOR_OFFSET)
+                        cmd_token.RemoteChannel = BinaryArrayReadWrite.BinaryDataReader.UShortValue(rev, FENRIRA_CMD_REMOTE_CHANNEL_OFFSET)
+                        cmd_token.RecordSideNumber = BinaryArrayReadWrite.BinaryDataReader.StringValue(rev, FENRIRA_CMD_RECORDSIDENUMBER_OFFSET, 20)
+                        cmd_token.RemoteSideNumber = BinaryArrayReadWrite.BinaryDataReader.StringValue(rev, FENRIRA_CMD_REMOTESIDENUMBER_OFFSET, 20)
 
-                        If (cmd_token.Command = 1) Then
+                        If (cmd_token.Command = APP_RECORD_CTRL.APP_RECORD_START) Then
                             If (token.available) Then
                                 token.available = False
                                 token.StopTime = Format(Now, "yyyy/MM/dd HH:mm:ss")
-                                token.RecordStatus = 0
+                                token.RecordStatus = APP_RECORD_CTRL.APP_RECORD_STOP
                                 token.RecordStatusKey = Sys_Status_Stop_Key
                                 ShowListViewOnLine(token)
-                                SaveZalroNorToMySql(0, token)
+                                SaveZalroNorToMySql(APP_RECORD_CTRL.APP_RECORD_STOP, token)
 
                                 ConverQueue.Enqueue(token)
 
@@ -364,19 +364,19 @@ Public Class mainFrm
                             token.SaveRxCnt = 0
                             ReDim token.SaveTxBuff(1024)
                             ReDim token.SaveRxBuff(1024)
-                            token.RecordStatus = 1
+                            token.RecordStatus = APP_RECORD_CTRL.APP_RECORD_START
                             token.RecordStatusKey = Sys_Status_Recording_Key
                             ShowListViewOnLine(token)
-                            SaveZalroNorToMySql(1, token)
+                            SaveZalroNorToMySql(APP_RECORD_CTRL.APP_RECORD_START, token)
                             token.available = True
-                        ElseIf (cmd_token.Command = 0) Then
+                        ElseIf (cmd_token.Command = APP_RECORD_CTRL.APP_RECORD_STOP) Then
                             If (token.available) Then
                                 token.available = False
                                 token.StopTime = Format(Now, "yyyy/MM/dd HH:mm:ss")
-                                token.RecordStatus = 0
+                                token.RecordStatus = APP_RECORD_CTRL.APP_RECORD_STOP
                                 token.RecordStatusKey = Sys_Status_Stop_Key
                                 ShowListViewOnLine(token)
-                                SaveZalroNorToMySql(0, token)
+                                SaveZalroNorToMySql(APP_RECORD_CTRL.APP_RECORD_STOP, token)
                                 ConverQueue.Enqueue(token)
                             End If
                         End If
@@ -385,14 +385,14 @@ Public Class mainFrm
                         If (token.available = False) Then
                             Continue While
                         End If
-                        If (cmd_token.Signature = 21074) Then
-                            rtp_token.Direction = BinaryArrayReadWrite.BinaryDataReader.ByteValue(rev, 8)
-                            rtp_token.CodecType = BinaryArrayReadWrite.BinaryDataReader.ByteValue(rev, 9)
-                            rtp_token.RtpHeader.version = BinaryArrayReadWrite.BinaryDataReader.ByteValue(rev, 12)
-                            rtp_token.RtpHeader.payloadtype = BinaryArrayReadWrite.BinaryDataReader.ByteValue(rev, 13)
-                            rtp_token.RtpHeader.seqno = BinaryArrayReadWrite.BinaryDataReader.UShortValue(rev, 14)
-                            rtp_token.RtpHeader.tstamp = BinaryArrayReadWrite.BinaryDataReader.UIntegerValue(rev, 16)
-                            rtp_token.RtpHeader.ssrc = BinaryArrayReadWrite.BinaryDataReader.UIntegerValue(rev, 20)
+                        If (cmd_token.Signature = FENRIRA_RTP_SIGNATURE) Then
+                            rtp_token.Direction = BinaryArrayReadWrite.BinaryDataReader.ByteValue(rev, FENRIRA_RTP_DIRECTION_OFFSET)
+                            rtp_token.CodecType = BinaryArrayReadWrite.BinaryDataReader.ByteValue(rev, FENRIRA_RTP_CODECTYPE_OFFSET)
+                            rtp_token.RtpHeader.version = BinaryArrayReadWrite.BinaryDataReader.ByteValue(rev, FENRIRA_RTP_HEADER_VERSION_OFFSET)
+                            rtp_token.RtpHeader.payloadtype = BinaryArrayReadWrite.BinaryDataReader.ByteValue(rev, FENRIRA_RTP_HEADER_PAYLOADTYPE_OFFSET)
+                            rtp_token.RtpHeader.seqno = BinaryArrayReadWrite.BinaryDataReader.UShortValue(rev, FENRIRA_RTP_HEADER_SEQNO_OFFSET)
+                            rtp_token.RtpHeader.tstamp = BinaryArrayReadWrite.BinaryDataReader.UIntegerValue(rev, FENRIRA_RTP_HEADER_TSAMP_OFFSET)
+                            rtp_token.RtpHeader.ssrc = BinaryArrayReadWrite.BinaryDataReader.UIntegerValue(rev, FENRIRA_RTP_HEADER_SSRC_OFFSET)
 
                             token.PackageIdx = token.PackageIdx + 1
 
@@ -404,10 +404,10 @@ Public Class mainFrm
                                 token.AliveCheck = 0
                                 token.FileNameTx = token.RecordFileName + "-TX.raw"
                                 token.FileNameRx = token.RecordFileName + "-RX.raw"
-                                If (rtp_token.Direction = 0) Then
-                                    Array.Copy(rev, 24, token.SaveTxBuff, token.SaveTxCnt, rev.Length - 24)
+                                If (rtp_token.Direction = APP_RECORD_DIRECTION.APP_RECORD_TX) Then
+                                    Array.Copy(rev, FENRIRA_RTP_HEADER_PAYLOAD_OFFSET, token.SaveTxBuff, token.SaveTxCnt, rev.Length - FENRIRA_RTP_HEADER_PAYLOAD_OFFSET)
 
-                                    token.SaveTxCnt = token.SaveTxCnt + (rev.Length - 24)
+                                    token.SaveTxCnt = token.SaveTxCnt + (rev.Length - FENRIRA_RTP_HEADER_PAYLOAD_OFFSET)
                                     If (token.SaveTxCnt >= SaveBoundCnt) Then
                                         token.FsTx = New System.IO.FileStream(token.SavePath + "/" + token.FileNameTx, System.IO.FileMode.Append)
                                         token.FsTx.Write(token.SaveTxBuff, 0, token.SaveTxCnt)
@@ -415,9 +415,9 @@ Public Class mainFrm
                                         token.FsTx.Close()
                                         token.SaveTxCnt = 0
                                     End If
-                                ElseIf (rtp_token.Direction = 1) Then
-                                    Array.Copy(rev, 24, token.SaveRxBuff, token.SaveRxCnt, rev.Length - 24)
-                                    token.SaveRxCnt = token.SaveRxCnt + (rev.Length - 24)
+                                ElseIf (rtp_token.Direction = APP_RECORD_DIRECTION.APP_RECORD_RX) Then
+                                    Array.Copy(rev, FENRIRA_RTP_HEADER_PAYLOAD_OFFSET, token.SaveRxBuff, token.SaveRxCnt, rev.Length - FENRIRA_RTP_HEADER_PAYLOAD_OFFSET)
+                                    token.SaveRxCnt = token.SaveRxCnt + (rev.Length - FENRIRA_RTP_HEADER_PAYLOAD_OFFSET)
                                     If (token.SaveRxCnt >= SaveBoundCnt) Then
                                         token.FsRx = New System.IO.FileStream(token.SavePath + "/" + token.FileNameRx, System.IO.FileMode.Append)
                                         token.FsRx.Write(token.SaveRxBuff, 0, token.SaveRxCnt)
@@ -513,10 +513,10 @@ Public Class mainFrm
             lvItem.SubItems(4).Text = ChannelToken.RecordSideNumber
             lvItem.SubItems(5).Text = ChannelToken.RecordFileName
             lvItem.SubItems(6).Text = ChannelToken.RecordStatusKey
-            If (ChannelToken.RecordStatus = 2) Then
+            If (ChannelToken.RecordStatus = APP_RECORD_CTRL.APP_RECORD_TIMEOUT) Then
                 lvItem.SubItems(6).BackColor = Color.YellowGreen
                 lvItem.SubItems(6).ForeColor = Color.Black
-            ElseIf (ChannelToken.RecordStatus = 1) Then
+            ElseIf (ChannelToken.RecordStatus = APP_RECORD_CTRL.APP_RECORD_START) Then
                 lvItem.SubItems(6).BackColor = Color.DarkRed
                 lvItem.SubItems(6).ForeColor = Color.White
             Else
@@ -552,7 +552,7 @@ Public Class mainFrm
             End If
             newItem.SubItems.Add("")
             OnLineListView.Items.Add(newItem)
-            If (ChannelToken.RecordStatus = 1) Then
+            If (ChannelToken.RecordStatus = APP_RECORD_CTRL.APP_RECORD_START) Then
                 newItem.SubItems(6).BackColor = Color.DarkRed
                 newItem.SubItems(6).ForeColor = Color.White
             Else
@@ -591,7 +591,7 @@ Public Class mainFrm
             Exit Sub
         End If
         Try
-            If Command = 1 Then
+            If Command = APP_RECORD_CTRL.APP_RECORD_START Then
                 comStr = ""
                 comStr = "INSERT INTO mr_channel_recorder"
                 comStr = comStr + " (Mac, Channel, RemoteChannel,RecordSideNumber,RemoteSideNumber,StartTime,StopTime,FileName,Originator,CodecType) VALUES"
@@ -605,7 +605,7 @@ Public Class mainFrm
                 Else
                     GeneralService.MR_WiteMessageTxt("MAC=" + ChannelToken.MacStr + ",Channel=" + CStr(ChannelToken.Channel) + ",StartTime=" + ChannelToken.StartTime + ",StopTime=" + ChannelToken.StartTime + ",RecordFileName=" + ChannelToken.RecordFileName + "," + ChannelToken.RecordStatusKey + ",INSERT Fail!")
                 End If
-            ElseIf Command = 0 Then
+            ElseIf Command = APP_RECORD_CTRL.APP_RECORD_STOP Then
                 comStr = ""
                 comStr = comStr + "Update mr_channel_recorder Set "
                 comStr = comStr + "StopTime='" + SqlQuote(ChannelToken.StopTime) + "', "
@@ -633,17 +633,17 @@ Public Class mainFrm
         Dim EquipmentIdx As Integer
         Dim ChannelIdx As Integer
 
-        For EquipmentIdx = 0 To 20
-            For ChannelIdx = 0 To 100
+        For EquipmentIdx = 0 To MAX_FENRIRA_NUM
+            For ChannelIdx = 0 To MAX_FENRIRA_CHANNEL
                 If (FenriraEquipToken(EquipmentIdx).ChannelState(ChannelIdx).available) Then
                     If (FenriraEquipToken(EquipmentIdx).ChannelState(ChannelIdx).AliveCheck >= 6) Then
                         FenriraEquipToken(EquipmentIdx).ChannelState(ChannelIdx).available = False
                         FenriraEquipToken(EquipmentIdx).ChannelState(ChannelIdx).StopTime = Format(Now, "yyyy/MM/dd HH:mm:ss")
                         FenriraEquipToken(EquipmentIdx).ChannelState(ChannelIdx).AliveCheck = 0
-                        FenriraEquipToken(EquipmentIdx).ChannelState(ChannelIdx).RecordStatus = 2
+                        FenriraEquipToken(EquipmentIdx).ChannelState(ChannelIdx).RecordStatus = APP_RECORD_CTRL.APP_RECORD_TIMEOUT
                         FenriraEquipToken(EquipmentIdx).ChannelState(ChannelIdx).RecordStatusKey = Sys_Status_Timeout_Key
                         ShowListViewOnLine(FenriraEquipToken(EquipmentIdx).ChannelState(ChannelIdx))
-                        SaveZalroNorToMySql(0, FenriraEquipToken(EquipmentIdx).ChannelState(ChannelIdx))
+                        SaveZalroNorToMySql(APP_RECORD_CTRL.APP_RECORD_STOP, FenriraEquipToken(EquipmentIdx).ChannelState(ChannelIdx))
                         ConverQueue.Enqueue(FenriraEquipToken(EquipmentIdx).ChannelState(ChannelIdx))
                     Else
                         FenriraEquipToken(EquipmentIdx).ChannelState(ChannelIdx).AliveCheck = FenriraEquipToken(EquipmentIdx).ChannelState(ChannelIdx).AliveCheck + 1
