@@ -51,7 +51,7 @@ Public Class DBClass
 
             If SQLConnection.State = ConnectionState.Closed Then
                 SQLConnection.Open()
-            ElseIf 1 = 1 Then
+            Else
                 SQLConnection.Close()
                 GeneralService.MR_WiteMessageTxt("SQLConnect-Connection is Closed")
             End If
@@ -71,10 +71,8 @@ Public Class DBClass
 
         Dim SQLdataReader As SQLiteDataReader = Nothing
         Dim SQLcommand As SQLiteCommand = New SQLiteCommand
-        Dim ReadCnt As Integer
         Dim RetryCnt As Integer
 
-        ReadCnt = 0
         RetryCnt = 0
 
         Try

@@ -37,7 +37,6 @@ Public Class FenriraRecordInfoFrm
 
 
                     EquipmentListView.Items.Add(itemx)
-                    itemx = Nothing
 
                 End While
             End If
@@ -132,7 +131,6 @@ Public Class FenriraRecordInfoFrm
         Dim wavRoot As String
         Dim allRawRoot As String
         Dim closeWavRoot As String
-        Dim channelRecordReader As SQLiteDataReader = Nothing
         Dim recordSelectArray(2) As String
 
         ' Stopping first halts any current audio and hides the progress bar before a new action
@@ -190,9 +188,6 @@ Public Class FenriraRecordInfoFrm
     End Sub
 
     Private Sub 刪除ToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs) Handles 刪除ToolStripMenuItem.Click
-        Dim channelRecordReader As SQLiteDataReader = Nothing
-
-
         Dim strErrMsg As String
 
         Dim msgAns As MsgBoxResult
@@ -218,8 +213,8 @@ Public Class FenriraRecordInfoFrm
         End If
 
         mac = MacTxt.Text
-        recordChannel = ChannelListView.FocusedItem.SubItems.Item(0).Text.ToString
-        recordFileName = ChannelListView.FocusedItem.SubItems.Item(6).Text.ToString
+        recordChannel = ChannelListView.FocusedItem.SubItems.Item(0).Text
+        recordFileName = ChannelListView.FocusedItem.SubItems.Item(6).Text
 
         strErrMsg = "MAC=" & mac & ", Channel=" & recordChannel & ", File Name=" & recordFileName & ".wav"
         msgAns = MsgBox("確定刪除?" & vbCrLf & strErrMsg, MsgBoxStyle.Question Or MsgBoxStyle.YesNo, "訊息")
@@ -271,8 +266,6 @@ Public Class FenriraRecordInfoFrm
         Dim msgAns As MsgBoxResult
         Dim wavPath As String
         Dim allRawRoot As String
-
-        Dim channelRecordReader As SQLiteDataReader = Nothing
 
         StopBtn.PerformClick()
 
@@ -335,13 +328,13 @@ Public Class FenriraRecordInfoFrm
         End If
 
         mac = MacTxt.Text
-        recordChannel = ChannelListView.FocusedItem.SubItems.Item(0).Text.ToString
+        recordChannel = ChannelListView.FocusedItem.SubItems.Item(0).Text
 
         ' "/n,/e," opens the channel's WAV folder in a new Explorer window. Shell does not wait,
         ' so the form stays usable.
         Dim processCmd As String = "C:\WINDOWS\EXPLORER.EXE /n,/e,"
         processCmd = processCmd & Sys_WavFileDir & "\" & mac & "\" & recordChannel
-        Dim ret As Long = Shell(processCmd, AppWinStyle.NormalFocus, False, -1)
+        Shell(processCmd, AppWinStyle.NormalFocus, False, -1)
     End Sub
 
     Private Sub 另存檔案ToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs) Handles 另存檔案ToolStripMenuItem.Click
@@ -476,7 +469,7 @@ Public Class FenriraRecordInfoFrm
                         ' Count is taken before Add, so the second, fourth and later rows get the
                         ' light grey background.
                         If (ChannelListView.Items.Count Mod 2) = 1 Then
-                            itemx.BackColor = System.Drawing.Color.FromArgb(CType(CType(242, Byte), Integer), CType(CType(242, Byte), Integer), CType(CType(242, Byte), Integer))
+                            itemx.BackColor = System.Drawing.Color.FromArgb(242, 242, 242)
                         End If
                         ChannelListView.Items.Add(itemx)
 

@@ -477,14 +477,11 @@ Module Module1
 
         Public Function ReadValue(ByVal section As String, ByVal key As String) As String
 
-            Dim _Path As String
             Dim _Length As Integer
             Dim _Return As New StringBuilder(255)
-            _Path = Me._Path
-            Dim _Default As String = ""
 
             ' The buffer holds 255 characters, and longer values come back cut short.
-            _Length = GetPrivateProfileString(section, key, _Default, _Return, 255, _Path)
+            _Length = GetPrivateProfileString(section, key, "", _Return, 255, _Path)
 
             ' A missing key and an empty value both return Nothing, so callers cannot tell them
             ' apart.
@@ -495,8 +492,6 @@ Module Module1
         End Function
 
         Public Sub WriteValue(ByVal section As String, ByVal key As String, ByVal value As String)
-
-            Dim _Path As String = Me._Path
 
             WritePrivateProfileString(section, key, value, _Path)
 

@@ -12,12 +12,7 @@ Public Class PlayerCtrlFrm
 
     Private Sub PlayerCtrlFrm_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         '複製檔案以避免播放器鎖定failover檔案  
-        Dim playerSize As Size
-
-        playerSize.Width = 240
-        playerSize.Height = 245
-
-        AxWindowsMediaPlayer1.Size = playerSize
+        AxWindowsMediaPlayer1.Size = New Size(240, 245)
 
         ' The copy's name is the current seconds plus the original name, so 07 and rec.wav give
         ' 07rec.wav.

@@ -62,7 +62,7 @@ Public Class SearchFrm
     Private Sub SearchMySqlData()
         Dim rdr As SQLite.SQLiteDataReader = Nothing
         Dim item As ListViewItem
-        Dim wavRoot, pcmMixerWavRoot As String
+        Dim pcmMixerWavRoot As String
         Dim startNumber As Integer = 0
 
         If DBHandle.getSqlConnectState = False Then
@@ -148,7 +148,6 @@ Public Class SearchFrm
 
                         item.SubItems.Add(GeneralService.GetCodecTypeString(Val(rdr("CodecType").ToString)))
 
-                        wavRoot = Sys_RawDataDir & "\" & rdr("Mac").ToString & "\" & rdr("Channel").ToString & "\" & rdr("FileName").ToString
                         pcmMixerWavRoot = Sys_WavFileDir & "\" & rdr("Mac").ToString & "\" & rdr("Channel").ToString & "\" & rdr("FileName").ToString & ".wav"
 
                         If My.Computer.FileSystem.FileExists(pcmMixerWavRoot) Then
@@ -209,7 +208,6 @@ Public Class SearchFrm
     Private Sub 刪除ToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles 刪除ToolStripMenuItem.Click
         Dim Channel, macAddr, delFileName, SearchName, delWaveFileName, delRawFileName As String
         Dim res As MsgBoxResult
-        Dim rdr As SQLite.SQLiteDataReader = Nothing
 
         ' Any playback is stopped and the progress bar is hidden before the files can be removed.
         StopBtn.PerformClick()
@@ -222,9 +220,9 @@ Public Class SearchFrm
 
         ' Subitem indexes follow the designer column order: 0 Mac, 1 Channel, 7 FileName, 9 codec,
         ' 10 size, 11 seconds.
-        macAddr = ChannelListView.FocusedItem.SubItems(0).Text.ToString
-        Channel = ChannelListView.FocusedItem.SubItems(1).Text.ToString
-        delFileName = ChannelListView.FocusedItem.SubItems(7).Text.ToString
+        macAddr = ChannelListView.FocusedItem.SubItems(0).Text
+        Channel = ChannelListView.FocusedItem.SubItems(1).Text
+        delFileName = ChannelListView.FocusedItem.SubItems(7).Text
 
         SearchName = "MAC=" & macAddr & ", Channel=" & Channel & ", File Name=" & delFileName & ".wav"
         res = MsgBox("確定刪除?" & vbCrLf & SearchName, MsgBoxStyle.Question Or MsgBoxStyle.YesNo, "訊息")
@@ -278,16 +276,15 @@ Public Class SearchFrm
             Exit Sub
         End If
 
-        macAddr = ChannelListView.FocusedItem.SubItems(0).Text.ToString
-        Channel = ChannelListView.FocusedItem.SubItems(1).Text.ToString
+        macAddr = ChannelListView.FocusedItem.SubItems(0).Text
+        Channel = ChannelListView.FocusedItem.SubItems(1).Text
 
         Dim command As String
-        Dim rc As Long
         ' /n,/e, opens a new Explorer window on the folder; the quotes keep paths with spaces
         ' intact.
         command = "C:\WINDOWS\EXPLORER.EXE /n,/e,"
         command = command & """" & Sys_WavFileDir & "\" & macAddr & "\" & Channel & """"
-        rc = Shell(command, AppWinStyle.NormalFocus, False)
+        Shell(command, AppWinStyle.NormalFocus, False)
 
     End Sub
 
@@ -434,7 +431,6 @@ Public Class SearchFrm
     Private Sub PlayBtn_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PlayBtn.Click
         Dim pcmMixerWavRoot, pcmRawRoot, DataSplit() As String
         Dim codecTypeVal As Integer
-        Dim rdr As SQLite.SQLiteDataReader = Nothing
         Dim wavName As String
 
         StopBtn.PerformClick()
@@ -446,8 +442,8 @@ Public Class SearchFrm
 
         ReDim DataSplit(2)
 
-        DataSplit(0) = ChannelListView.FocusedItem.SubItems(0).Text.ToString
-        DataSplit(1) = ChannelListView.FocusedItem.SubItems(1).Text.ToString
+        DataSplit(0) = ChannelListView.FocusedItem.SubItems(0).Text
+        DataSplit(1) = ChannelListView.FocusedItem.SubItems(1).Text
 
         pcmRawRoot = Sys_RawDataDir & "\" & DataSplit(0) & "\" & DataSplit(1) & "\" & ChannelListView.FocusedItem.SubItems(7).Text
 

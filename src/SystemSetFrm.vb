@@ -67,7 +67,6 @@ Public Class SystemSetFrm
 
         Sys_Delete_Day = Val(DelDayTxt.Text)
 
-        tmp = Nothing
         tmp = MyIniFile.ReadValue("System", "DeleteDataChk1")
         If tmp = Nothing Or Val(tmp) = 1 Then
             DelDataChk1.Checked = True
@@ -76,7 +75,6 @@ Public Class SystemSetFrm
         End If
         Sys_Delete_Chk1 = DelDataChk1.Checked
 
-        tmp = Nothing
         tmp = MyIniFile.ReadValue("System", "DeleteDataChk2")
         If tmp = Nothing Or Val(tmp) = 1 Then
             DelDataChk2.Checked = True
@@ -85,7 +83,6 @@ Public Class SystemSetFrm
         End If
         Sys_Delete_Chk2 = DelDataChk2.Checked
 
-        tmp = Nothing
         tmp = MyIniFile.ReadValue("System", "DeleteDataChk3")
         If tmp = Nothing Or Val(tmp) = 1 Then
             DelDataChk3.Checked = True

@@ -53,11 +53,8 @@ Public Class mainFrm
 
     Private Sub mainFrm_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
 
-        Dim DrRtn As DialogResult = DialogResult.No
-
         loginFrm.FormBorderStyle = Windows.Forms.FormBorderStyle.None
-        DrRtn = loginFrm.ShowDialog()
-        If DrRtn = DialogResult.Yes Then
+        If loginFrm.ShowDialog() = DialogResult.Yes Then
             UnlockItem()
         Else
             e.Cancel = True
@@ -94,11 +91,8 @@ Public Class mainFrm
         End If
         If sqlRead.HasRows Then
             While sqlRead.Read
-                Dim mac_ As String
                 FenriraEquipToken(i).MacStr = sqlRead.Item("Mac")
-                mac_ = sqlRead.Item("Mac").ToString()
-                mac_ = mac_.Substring(4, 8)
-                FenriraEquipToken(i).Mac = Convert.ToUInt32(mac_, 16)
+                FenriraEquipToken(i).Mac = Convert.ToUInt32(sqlRead.Item("Mac").ToString().Substring(4, 8), 16)
                 FenriraEquipToken(i).PhoneNumber = sqlRead.Item("PhoneNumber").ToString()
                 FenriraEquipToken(i).LocationName = sqlRead.Item("LocationName").ToString()
                 i = i + 1
@@ -108,19 +102,10 @@ Public Class mainFrm
     End Sub
 
     Private Function ZalroNorMySqlDatabase(ByVal UserName As String, ByVal Password As String) As Boolean
-        Dim strHostIP As String
-        Dim strAccount As String
-        Dim strPassword As String
-        Dim strDbName As String
-
         Try
-            strHostIP = Sys_DB_HostIP
-            strAccount = UserName
-            strPassword = Password
-            strDbName = Sys_DB_DbName
             If Not IsNothing(DBHandle) Then DBHandle.Close()
             DBHandle = New DBClass
-            DBHandle.SQLConnect(strHostIP, strAccount, strPassword, strDbName)
+            DBHandle.SQLConnect(Sys_DB_HostIP, UserName, Password, Sys_DB_DbName)
             If (DBHandle.getSqlConnectState) Then
                 Me.Text = projectStr + " " + versionStr + " - (資料庫已連線)"
                 ZalroNorParseMySqlInit()
@@ -259,7 +244,6 @@ Public Class mainFrm
                     Dim CodecType As Integer
                     Dim rawFileName As String
 
-                    token = New ChannelStateTag
                     token = ConverQueue.Dequeue
                     rawFileName = token.RecordFileName
 
@@ -443,7 +427,6 @@ Public Class mainFrm
     End Sub
 
     Private Sub PlayBtn_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PlayBtn.Click
-        Dim idx As Integer
         Dim rtnWavPath As String
         Dim sourcePath As String
         Dim strArray() As String
@@ -464,14 +447,14 @@ Public Class mainFrm
             Exit Sub
         End If
 
-        sideKey = OnLineListView.FocusedItem.SubItems(0).Text.ToString()
+        sideKey = OnLineListView.FocusedItem.SubItems(0).Text
         strArray = sideKey.Split(":"c)
         If strArray.Length <> 2 Then
             Exit Sub
         End If
 
-        sourcePath = Sys_RawDataDir + "\" + strArray(0) + "\" + CStr(strArray(1)) + "\" + OnLineListView.FocusedItem.SubItems(5).Text
-        wavPath = Sys_WavFileDir + "\" + strArray(0) + "\" + CStr(strArray(1)) + "\" + OnLineListView.FocusedItem.SubItems(5).Text + ".wav"
+        sourcePath = Sys_RawDataDir + "\" + strArray(0) + "\" + strArray(1) + "\" + OnLineListView.FocusedItem.SubItems(5).Text
+        wavPath = Sys_WavFileDir + "\" + strArray(0) + "\" + strArray(1) + "\" + OnLineListView.FocusedItem.SubItems(5).Text + ".wav"
         If My.Computer.FileSystem.FileExists(wavPath) = True Then
             PlayerCtrlFrm.PlayWavFile.Text = wavPath
             PlayerCtrlFrm.ShowDialog()
@@ -685,10 +668,7 @@ Public Class mainFrm
     End Sub
 
     Private Sub 參數設定ToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles 參數設定ToolStripMenuItem.Click
-        Dim RtnResult As DialogResult
-
-        RtnResult = SystemSetFrm.ShowDialog()
-        If RtnResult = Windows.Forms.DialogResult.OK Then
+        If SystemSetFrm.ShowDialog() = Windows.Forms.DialogResult.OK Then
             ZalroNorClose()
             ZalroNorInit()
             ZalroNorMySqlDatabase(Sys_DB_UserName, Sys_DB_Password)
@@ -771,11 +751,9 @@ Public Class mainFrm
     End Sub
 
     Private Sub LockBtn_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles LockBtn.Click
-        Dim DrRtn As DialogResult = DialogResult.No
         If LockBtn.Text = "解除鎖定" Then
             loginFrm.FormBorderStyle = Windows.Forms.FormBorderStyle.None
-            DrRtn = loginFrm.ShowDialog()
-            If DrRtn = DialogResult.Yes Then
+            If loginFrm.ShowDialog() = DialogResult.Yes Then
                 UnlockItem()
             End If
         Else

@@ -257,11 +257,7 @@ Public Class BinaryDataReader
     ByVal index As Integer _
     ) As Byte
 
-        Dim result As Byte
-
-        result = data(index)
-
-        Return result
+        Return data(index)
 
     End Function
     '-----------------------------------------------------------------
