@@ -36,7 +36,7 @@ Public Class DBClass
             SQLConnect(Sys_DB_HostIP, Sys_DB_UserName, Sys_DB_Password, Sys_DB_DbName)
             If Not IsNothing(SQLConnection) AndAlso SQLConnection.State = ConnectionState.Open Then Return True
 
-            GeneralService.MR_WiteMessageTxt("資訊庫(DB)連線錯誤")
+            GeneralService.MR_WriteMessageTxt("資訊庫(DB)連線錯誤")
             Return False
         End Get
     End Property
@@ -53,11 +53,11 @@ Public Class DBClass
                 SQLConnection.Open()
             Else
                 SQLConnection.Close()
-                GeneralService.MR_WiteMessageTxt("SQLConnect-Connection is Closed")
+                GeneralService.MR_WriteMessageTxt("SQLConnect-Connection is Closed")
             End If
 
         Catch SQLException As Exception
-            GeneralService.MR_WiteMessageTxt("SQLConnect-" + SQLException.Message)
+            GeneralService.MR_WriteMessageTxt("SQLConnect-" + SQLException.Message)
             SQLConnection.Close()
             SQLConnection = New System.Data.SQLite.SQLiteConnection
 
@@ -89,7 +89,7 @@ Public Class DBClass
 
             End While
         Catch SQLException As Exception
-            GeneralService.MR_WiteMessageTxt("SQLQueryCommand-" + SQLException.Message)
+            GeneralService.MR_WriteMessageTxt("SQLQueryCommand-" + SQLException.Message)
 
         End Try
 
@@ -111,7 +111,7 @@ Public Class DBClass
                 resultRowCnt = .ExecuteNonQuery()
             End With
         Catch SQLException As Exception
-            GeneralService.MR_WiteMessageTxt("SQLNonQueryCommand-" + SQLException.Message)
+            GeneralService.MR_WriteMessageTxt("SQLNonQueryCommand-" + SQLException.Message)
         End Try
         SQLcommand = Nothing
         If (resultRowCnt > 0) Then

@@ -42,7 +42,7 @@ Public Class FenriraRecordInfoFrm
             End If
             If IsNothing(equipmentReader) = False Then equipmentReader.Close()
         Catch ex As Exception
-            GeneralService.MR_WiteMessageTxt(ex.Message)
+            GeneralService.MR_WriteMessageTxt(ex.Message)
             If IsNothing(equipmentReader) = False Then equipmentReader.Close()
         End Try
     End Sub
@@ -84,7 +84,7 @@ Public Class FenriraRecordInfoFrm
             comStr = comStr & "where Mac='" & Replace(MacTxt.Text, "'", "''") & "'"
             DBHandle.SQLNonQueryCommand(comStr)
 
-            GeneralService.MR_WiteMessageTxt("設備MAC=" & MacTxt.Text & " 修改完成!")
+            GeneralService.MR_WriteMessageTxt("設備MAC=" & MacTxt.Text & " 修改完成!")
             MsgBox("修改完成!", MsgBoxStyle.OkOnly, "訊息")
 
             ParseFenriraEquipmentInit()
@@ -112,7 +112,7 @@ Public Class FenriraRecordInfoFrm
             comStr = comStr & "where Mac='" & Replace(MacTxt.Text, "'", "''") & "'"
             DBHandle.SQLNonQueryCommand(comStr)
 
-            GeneralService.MR_WiteMessageTxt("設備MAC=" & MacTxt.Text & " 刪除完成!")
+            GeneralService.MR_WriteMessageTxt("設備MAC=" & MacTxt.Text & " 刪除完成!")
             MsgBox("刪除完成!", MsgBoxStyle.OkOnly, "訊息")
 
             ParseFenriraEquipmentInit()
@@ -121,16 +121,16 @@ Public Class FenriraRecordInfoFrm
     End Sub
 
     Private Sub StopBtn_Click(sender As Object, e As System.EventArgs) Handles StopBtn.Click
-        StopPorgressBarShow()
+        StopProgressBarShow()
         My.Computer.Audio.Stop()
     End Sub
 
 
     Private Sub PlayBtn_Click(sender As Object, e As System.EventArgs) Handles PlayBtn.Click
-        Dim valueSelect As Integer
+        Dim codecType As Integer
         Dim wavRoot As String
         Dim allRawRoot As String
-        Dim closeWavRoot As String
+        Dim convertedWavRoot As String
         Dim recordSelectArray(2) As String
 
         ' Stopping first halts any current audio and hides the progress bar before a new action
@@ -163,17 +163,17 @@ Public Class FenriraRecordInfoFrm
             Return
         End If
 
-        valueSelect = GeneralService.GetCodecTypeValue(ChannelListView.FocusedItem.SubItems.Item(8).Text)
+        codecType = GeneralService.GetCodecTypeValue(ChannelListView.FocusedItem.SubItems.Item(8).Text)
 
-        closeWavRoot = GeneralService.MR_TranslateAndMixerToWav(allRawRoot, wavRoot, valueSelect)
+        convertedWavRoot = GeneralService.MR_TranslateAndMixerToWav(allRawRoot, wavRoot, codecType)
         ' Conversion counts as failed when it returns an empty or Nothing path, or a path with no
         ' file behind it.
-        If closeWavRoot <> Nothing And My.Computer.FileSystem.FileExists(closeWavRoot) Then
-            PlayerCtrlFrm.PlayWavFile.Text = closeWavRoot
+        If convertedWavRoot <> Nothing And My.Computer.FileSystem.FileExists(convertedWavRoot) Then
+            PlayerCtrlFrm.PlayWavFile.Text = convertedWavRoot
             PlayerCtrlFrm.ShowDialog()
             Return
         Else
-            MsgBox(closeWavRoot & " 檔案無效或不存在!", MsgBoxStyle.Critical, "訊息")
+            MsgBox(convertedWavRoot & " 檔案無效或不存在!", MsgBoxStyle.Critical, "訊息")
             Return
         End If
 
@@ -249,7 +249,7 @@ Public Class FenriraRecordInfoFrm
             End If
 
 
-            GeneralService.MR_WiteMessageTxt("已刪除-" & strErrMsg)
+            GeneralService.MR_WriteMessageTxt("已刪除-" & strErrMsg)
             MsgBox("已刪除-" & strErrMsg, MsgBoxStyle.Information, "訊息")
 
             ChannelListView.FocusedItem.Remove()
@@ -305,7 +305,7 @@ Public Class FenriraRecordInfoFrm
                 My.Computer.FileSystem.DeleteDirectory(allRawRoot, FileIO.DeleteDirectoryOption.DeleteAllContents)
             End If
 
-            GeneralService.MR_WiteMessageTxt("設備MAC=" & MacTxt.Text & " 已刪除全部紀錄!")
+            GeneralService.MR_WriteMessageTxt("設備MAC=" & MacTxt.Text & " 已刪除全部紀錄!")
             MsgBox("已刪除全部紀錄!", MsgBoxStyle.Information, "訊息")
             ChannelListView.Items.Clear()
         Else
@@ -486,7 +486,7 @@ Public Class FenriraRecordInfoFrm
             End If
 
         Catch ex As Exception
-            GeneralService.MR_WiteMessageTxt(ex.Message)
+            GeneralService.MR_WriteMessageTxt(ex.Message)
             channelRecordReader.Close()
         End Try
 
@@ -554,14 +554,14 @@ Public Class FenriraRecordInfoFrm
 
 
         Catch ex As Exception
-            GeneralService.MR_WiteMessageTxt(ex.Message)
+            GeneralService.MR_WriteMessageTxt(ex.Message)
             channelRecordReader.Close()
         End Try
 
     End Sub
 
 
-    Private Sub PlayPorgressBarShow(wavRoot As String)
+    Private Sub PlayProgressBarShow(wavRoot As String)
         Dim showTimeStr As String
         Dim wavTotalTime As Double
         showTimeStr = GeneralService.MR_GetWavFileTimeString(wavRoot)
@@ -582,7 +582,7 @@ Public Class FenriraRecordInfoFrm
     ''' <summary>
     ''' Value is reset before the bar is hidden, so the next playback starts from an empty bar.
     ''' </summary>
-    Private Sub StopPorgressBarShow()
+    Private Sub StopProgressBarShow()
         ToolStripStatusLabel2.Visible = False
         ToolStripProgressBar1.Value = 0
         ToolStripProgressBar1.Visible = False
@@ -621,8 +621,8 @@ Public Class FenriraRecordInfoFrm
         Dim recordSelectArray(2) As String
         Dim wavRoot As String
         Dim allRawRoot As String
-        Dim closeWavRoot As String
-        Dim valueSelect As Integer
+        Dim convertedWavRoot As String
+        Dim codecType As Integer
 
 
         recordSelectArray(0) = MacTxt.Text
@@ -635,10 +635,10 @@ Public Class FenriraRecordInfoFrm
             Exit Sub
         End If
 
-        valueSelect = GeneralService.GetCodecTypeValue(ChannelListView.FocusedItem.SubItems.Item(8).Text)
+        codecType = GeneralService.GetCodecTypeValue(ChannelListView.FocusedItem.SubItems.Item(8).Text)
 
-        closeWavRoot = GeneralService.MR_TranslateAndMixerToWav(allRawRoot, wavRoot, valueSelect)
-        If closeWavRoot <> Nothing And My.Computer.FileSystem.FileExists(closeWavRoot) Then
+        convertedWavRoot = GeneralService.MR_TranslateAndMixerToWav(allRawRoot, wavRoot, codecType)
+        If convertedWavRoot <> Nothing And My.Computer.FileSystem.FileExists(convertedWavRoot) Then
             ChannelListView.FocusedItem.SubItems.Item(9).Text = FormatNumber(My.Computer.FileSystem.GetFileInfo(wavRoot).Length / 1024 / 1024, 3) & "MB"
             ChannelListView.FocusedItem.SubItems.Item(10).Text = FormatNumber(GeneralService.MR_GetWavFileMilliSecondsTime(wavRoot) / 1000, 3)
         Else
@@ -652,8 +652,8 @@ Public Class FenriraRecordInfoFrm
         Dim recordSelectArray(2) As String
         Dim wavRoot As String
         Dim allRawRoot As String
-        Dim closeWavRoot As String
-        Dim valueSelect As Integer
+        Dim convertedWavRoot As String
+        Dim codecType As Integer
 
         recordSelectArray(0) = MacTxt.Text
         recordSelectArray(1) = ChannelListView.FocusedItem.SubItems.Item(0).Text
@@ -666,10 +666,10 @@ Public Class FenriraRecordInfoFrm
 
         End If
 
-        valueSelect = GeneralService.GetCodecTypeValue(ChannelListView.FocusedItem.SubItems.Item(8).Text)
+        codecType = GeneralService.GetCodecTypeValue(ChannelListView.FocusedItem.SubItems.Item(8).Text)
 
-        closeWavRoot = GeneralService.MR_TranslateAndMixerToWav(allRawRoot, wavRoot, valueSelect)
-        If closeWavRoot <> Nothing And My.Computer.FileSystem.FileExists(closeWavRoot) Then
+        convertedWavRoot = GeneralService.MR_TranslateAndMixerToWav(allRawRoot, wavRoot, codecType)
+        If convertedWavRoot <> Nothing And My.Computer.FileSystem.FileExists(convertedWavRoot) Then
             ChannelListView.FocusedItem.SubItems.Item(9).Text = FormatNumber(My.Computer.FileSystem.GetFileInfo(wavRoot).Length / 1024 / 1024, 3) & "MB"
             ChannelListView.FocusedItem.SubItems.Item(10).Text = FormatNumber(GeneralService.MR_GetWavFileMilliSecondsTime(wavRoot) / 1000, 3)
         Else

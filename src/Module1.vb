@@ -111,8 +111,8 @@ Module Module1
     Public Const FENRIRA_RTP_DIRECTION_OFFSET As Integer = 8
     Public Const FENRIRA_RTP_CODECTYPE_OFFSET As Integer = 9
 
-    Public Const FENRIRA_RTP_DIRECTION_RESERVED2 As Integer = 10
-    Public Const FENRIRA_RTP_DIRECTION_RESERVED3 As Integer = 11
+    Public Const FENRIRA_RTP_RESERVED2_OFFSET As Integer = 10
+    Public Const FENRIRA_RTP_RESERVED3_OFFSET As Integer = 11
     ''' <summary>
     ''' The 12-byte FENRIRA prefix is followed by the 12-byte RTP header at 12 to 23, and the payload
     ''' starts at 24.
@@ -155,8 +155,8 @@ Module Module1
         Public Direction As Byte
         ' Which record codec type from EL record line.  G.711, G.723, G.736?
         Public CodecType As Byte
-        Public Reserver2 As Byte
-        Public Reserver3 As Byte
+        Public Reserved2 As Byte
+        Public Reserved3 As Byte
         ''' <summary>
         ''' The RTP header fields follow at byte offsets 12, 13, 14, 16 and 20.
         ''' </summary>
@@ -232,7 +232,7 @@ Module Module1
         Public Const GS_SUCCESS As Integer = 0
         Public Const GS_FAIL As Integer = -1
 
-        Public Shared Function GetFenriraEquipmentIndxeByMac(ByVal mac As UInt32) As Integer
+        Public Shared Function GetFenriraEquipmentIndexByMac(ByVal mac As UInt32) As Integer
             Dim idx As Integer
 
             ' The loop runs 0 To MAX_FENRIRA_NUM, covering all 21 slots. Unused slots hold Mac 0, so
@@ -383,7 +383,7 @@ Module Module1
             Return wavFile
         End Function
 
-        Public Shared Sub MR_WiteMessageTxt(ByVal msgbuff As String)
+        Public Shared Sub MR_WriteMessageTxt(ByVal msgbuff As String)
             Dim fs As System.IO.StreamWriter
             Dim fname As String
 

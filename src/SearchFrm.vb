@@ -184,7 +184,7 @@ Public Class SearchFrm
             End If
 
         Catch ex As Exception
-            GeneralService.MR_WiteMessageTxt(ex.Message)
+            GeneralService.MR_WriteMessageTxt(ex.Message)
             rdr.Close()
         End Try
     End Sub
@@ -258,7 +258,7 @@ Public Class SearchFrm
                 My.Computer.FileSystem.DeleteFile(delRawFileName & "-TX.raw")
             End If
 
-            GeneralService.MR_WiteMessageTxt("已刪除-" + SearchName)
+            GeneralService.MR_WriteMessageTxt("已刪除-" + SearchName)
             MsgBox("已刪除-" + SearchName, MsgBoxStyle.Information, "訊息")
 
             ' This reloads the current page only; RecordNum and the page list stay as they were
@@ -414,7 +414,7 @@ Public Class SearchFrm
             End If
 
         Catch ex As Exception
-            GeneralService.MR_WiteMessageTxt(ex.Message)
+            GeneralService.MR_WriteMessageTxt(ex.Message)
             rdr.Close()
         End Try
     End Sub
@@ -471,11 +471,11 @@ Public Class SearchFrm
     End Sub
 
     Private Sub StopBtn_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles StopBtn.Click
-        StopPorgressBarShow()
+        StopProgressBarShow()
         My.Computer.Audio.Stop()
     End Sub
 
-    Private Sub PlayPorgressBarShow(ByVal wavRoot As String)
+    Private Sub PlayProgressBarShow(ByVal wavRoot As String)
         Dim timeTxt As String
 
         timeTxt = GeneralService.MR_GetWavFileTimeString(wavRoot)
@@ -492,7 +492,7 @@ Public Class SearchFrm
         PlayBarTimer.Enabled = True
     End Sub
 
-    Private Sub StopPorgressBarShow()
+    Private Sub StopProgressBarShow()
         ToolStripStatusLabel2.Visible = False
         ToolStripProgressBar1.Value = 0
         ToolStripProgressBar1.Visible = False

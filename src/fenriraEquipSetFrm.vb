@@ -45,7 +45,7 @@ Public Class fenriraEquipSetFrm
 
         Catch ex As Exception
             ' Exceptions are logged only; the user sees no message.
-            GeneralService.MR_WiteMessageTxt(ex.Message)
+            GeneralService.MR_WriteMessageTxt(ex.Message)
         End Try
 
     End Sub

@@ -1,7 +1,7 @@
 Imports ZalroNor.Module1
 Public Class loginFrm
     Private sysIniT As Inifile
-    Private CheckSatus As Boolean = False
+    Private CheckStatus As Boolean = False
     Private Sub loginBtn_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles loginBtn.Click
         sysIniT = New Inifile(sysIniFile)
         Dim userName As String = sysIniT.ReadValue("SYSTEM", "UserName")
@@ -18,7 +18,7 @@ Public Class loginFrm
         sysIniT.Close()
         ' 比對
         If userName = Me.loginUserTxt.Text And userPass = Me.loginPassTxt.Text Then
-            CheckSatus = True
+            CheckStatus = True
             Me.DialogResult = Windows.Forms.DialogResult.Yes
         Else ' 帳密失敗
             MsgBox("帳號或密碼錯誤!!", MsgBoxStyle.Critical, "訊息")
@@ -37,7 +37,7 @@ Public Class loginFrm
         End If
     End Sub
     Private Sub loginFrm_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
-        If CheckSatus = False Then
+        If CheckStatus = False Then
             Me.DialogResult = Windows.Forms.DialogResult.No
         End If
     End Sub

@@ -11,9 +11,9 @@ Public Class mainFrm
 
     Dim SaveBoundCnt As Integer = 320
 
-    Dim ConverThread As System.Threading.Thread
+    Dim ConvertThread As System.Threading.Thread
 
-    Dim ConverQueue As Queue = Queue.Synchronized(New Queue(64))
+    Dim ConvertQueue As Queue = Queue.Synchronized(New Queue(64))
 
     Dim ServerString As String
 
@@ -35,8 +35,8 @@ Public Class mainFrm
             If IsNothing(ListenerRtpThread) = False Then
                 ListenerRtpThread.Abort()
             End If
-            If IsNothing(ConverThread) = False Then
-                ConverThread.Abort()
+            If IsNothing(ConvertThread) = False Then
+                ConvertThread.Abort()
             End If
 
             NotifyIcon1.Visible = False
@@ -116,7 +116,7 @@ Public Class mainFrm
                 NotifyIconDisplay("資料庫未連線", 3)
             End If
         Catch ex As Exception
-            GeneralService.MR_WiteMessageTxt(ex.Message)
+            GeneralService.MR_WriteMessageTxt(ex.Message)
         End Try
 
         DBHandle.Close()
@@ -221,8 +221,8 @@ Public Class mainFrm
         ListenerRtpThread = New System.Threading.Thread(AddressOf ListenerThreadRtpProcess)
         ListenerRtpThread.Start()
 
-        ConverThread = New System.Threading.Thread(AddressOf ConverThreadThreadProcess)
-        ConverThread.Start()
+        ConvertThread = New System.Threading.Thread(AddressOf ConvertThreadProcess)
+        ConvertThread.Start()
         RtpAliveTimer.Enabled = True
         ThreadMonitorTimer.Enabled = True
         DeleteTimer.Enabled = True
@@ -233,10 +233,10 @@ Public Class mainFrm
 
     End Sub
 
-    Private Sub ConverThreadThreadProcess()
+    Private Sub ConvertThreadProcess()
         Try
             While (True)
-                If ConverQueue.Count > 0 Then
+                If ConvertQueue.Count > 0 Then
                     Dim rtnStr As String
                     Dim sourcePath As String
                     Dim destPath As String
@@ -244,7 +244,7 @@ Public Class mainFrm
                     Dim CodecType As Integer
                     Dim rawFileName As String
 
-                    token = ConverQueue.Dequeue
+                    token = ConvertQueue.Dequeue
                     rawFileName = token.RecordFileName
 
                     sourcePath = Sys_RawDataDir + "\" + token.MacStr + "\" + CStr(token.Channel) + "\" + rawFileName
@@ -257,10 +257,10 @@ Public Class mainFrm
 
                     If (rtnStr = Nothing) Then
                         DisplayShowMessage("Convert file " + rawFileName + ".wav - Fail")
-                        GeneralService.MR_WiteMessageTxt("Convert file " + rawFileName + ".wav - Fail")
+                        GeneralService.MR_WriteMessageTxt("Convert file " + rawFileName + ".wav - Fail")
                     Else
                         DisplayShowMessage("Convert file " + rawFileName + ".wav - OK")
-                        GeneralService.MR_WiteMessageTxt("Convert file " + rawFileName + ".wav - OK")
+                        GeneralService.MR_WriteMessageTxt("Convert file " + rawFileName + ".wav - OK")
                     End If
                     System.Threading.Thread.Sleep(800)
 
@@ -294,7 +294,7 @@ Public Class mainFrm
                     If (cmd_token.Channel = Nothing Or cmd_token.Mac = Nothing) Then
                         Continue While
                     End If
-                    idx = GeneralService.GetFenriraEquipmentIndxeByMac(cmd_token.Mac)
+                    idx = GeneralService.GetFenriraEquipmentIndexByMac(cmd_token.Mac)
                     If (idx = -1) Then
                         Continue While
                     End If
@@ -318,7 +318,7 @@ Public Class mainFrm
                                 ShowListViewOnLine(token)
                                 SaveZalroNorToMySql(APP_RECORD_CTRL.APP_RECORD_STOP, token)
 
-                                ConverQueue.Enqueue(token)
+                                ConvertQueue.Enqueue(token)
 
                             End If
                             token.MacStr = Sys_RALNOMEX_MAC & Hex(cmd_token.Mac)
@@ -361,7 +361,7 @@ Public Class mainFrm
                                 token.RecordStatusKey = Sys_Status_Stop_Key
                                 ShowListViewOnLine(token)
                                 SaveZalroNorToMySql(APP_RECORD_CTRL.APP_RECORD_STOP, token)
-                                ConverQueue.Enqueue(token)
+                                ConvertQueue.Enqueue(token)
                             End If
                         End If
                         FenriraEquipToken(idx).ChannelState(cmd_token.Channel) = token
@@ -472,7 +472,7 @@ Public Class mainFrm
     End Sub
 
     Private Sub StopBtn_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles StopBtn.Click
-        StopPorgressBarShow()
+        StopProgressBarShow()
         My.Computer.Audio.Stop()
     End Sub
 
@@ -584,9 +584,9 @@ Public Class mainFrm
                 comStr = comStr + " '" + CStr(ChannelToken.CodecType) + "')"
 
                 If DBHandle.SQLNonQueryCommand(comStr) Then
-                    GeneralService.MR_WiteMessageTxt("MAC=" + ChannelToken.MacStr + ",Channel=" + CStr(ChannelToken.Channel) + ",StartTime=" + ChannelToken.StartTime + ",StopTime=" + ChannelToken.StartTime + ",RecordFileName=" + ChannelToken.RecordFileName + "," + ChannelToken.RecordStatusKey + ",INSERT OK!")
+                    GeneralService.MR_WriteMessageTxt("MAC=" + ChannelToken.MacStr + ",Channel=" + CStr(ChannelToken.Channel) + ",StartTime=" + ChannelToken.StartTime + ",StopTime=" + ChannelToken.StartTime + ",RecordFileName=" + ChannelToken.RecordFileName + "," + ChannelToken.RecordStatusKey + ",INSERT OK!")
                 Else
-                    GeneralService.MR_WiteMessageTxt("MAC=" + ChannelToken.MacStr + ",Channel=" + CStr(ChannelToken.Channel) + ",StartTime=" + ChannelToken.StartTime + ",StopTime=" + ChannelToken.StartTime + ",RecordFileName=" + ChannelToken.RecordFileName + "," + ChannelToken.RecordStatusKey + ",INSERT Fail!")
+                    GeneralService.MR_WriteMessageTxt("MAC=" + ChannelToken.MacStr + ",Channel=" + CStr(ChannelToken.Channel) + ",StartTime=" + ChannelToken.StartTime + ",StopTime=" + ChannelToken.StartTime + ",RecordFileName=" + ChannelToken.RecordFileName + "," + ChannelToken.RecordStatusKey + ",INSERT Fail!")
                 End If
             ElseIf Command = APP_RECORD_CTRL.APP_RECORD_STOP Then
                 comStr = ""
@@ -598,13 +598,13 @@ Public Class mainFrm
                 comStr = comStr + "and (FileName='" + SqlQuote(ChannelToken.RecordFileName) + "'))"
 
                 If DBHandle.SQLNonQueryCommand(comStr) Then
-                    GeneralService.MR_WiteMessageTxt("MAC=" + ChannelToken.MacStr + ",Channel=" + CStr(ChannelToken.Channel) + ",StartTime=" + ChannelToken.StartTime + ",StopTime=" + ChannelToken.StopTime + ",RecordFileName=" + ChannelToken.RecordFileName + "," + ChannelToken.RecordStatusKey + ",Update OK!")
+                    GeneralService.MR_WriteMessageTxt("MAC=" + ChannelToken.MacStr + ",Channel=" + CStr(ChannelToken.Channel) + ",StartTime=" + ChannelToken.StartTime + ",StopTime=" + ChannelToken.StopTime + ",RecordFileName=" + ChannelToken.RecordFileName + "," + ChannelToken.RecordStatusKey + ",Update OK!")
                 Else
-                    GeneralService.MR_WiteMessageTxt("MAC=" + ChannelToken.MacStr + ",Channel=" + CStr(ChannelToken.Channel) + ",StartTime=" + ChannelToken.StartTime + ",StopTime=" + ChannelToken.StopTime + ",RecordFileName=" + ChannelToken.RecordFileName + "," + ChannelToken.RecordStatusKey + ",Update Fail!")
+                    GeneralService.MR_WriteMessageTxt("MAC=" + ChannelToken.MacStr + ",Channel=" + CStr(ChannelToken.Channel) + ",StartTime=" + ChannelToken.StartTime + ",StopTime=" + ChannelToken.StopTime + ",RecordFileName=" + ChannelToken.RecordFileName + "," + ChannelToken.RecordStatusKey + ",Update Fail!")
                 End If
             End If
         Catch ex As Exception
-            GeneralService.MR_WiteMessageTxt(ex.Message)
+            GeneralService.MR_WriteMessageTxt(ex.Message)
         End Try
     End Sub
 
@@ -627,7 +627,7 @@ Public Class mainFrm
                         FenriraEquipToken(EquipmentIdx).ChannelState(ChannelIdx).RecordStatusKey = Sys_Status_Timeout_Key
                         ShowListViewOnLine(FenriraEquipToken(EquipmentIdx).ChannelState(ChannelIdx))
                         SaveZalroNorToMySql(APP_RECORD_CTRL.APP_RECORD_STOP, FenriraEquipToken(EquipmentIdx).ChannelState(ChannelIdx))
-                        ConverQueue.Enqueue(FenriraEquipToken(EquipmentIdx).ChannelState(ChannelIdx))
+                        ConvertQueue.Enqueue(FenriraEquipToken(EquipmentIdx).ChannelState(ChannelIdx))
                     Else
                         FenriraEquipToken(EquipmentIdx).ChannelState(ChannelIdx).AliveCheck = FenriraEquipToken(EquipmentIdx).ChannelState(ChannelIdx).AliveCheck + 1
                         DisplayShowMessage(FenriraEquipToken(EquipmentIdx).ChannelState(ChannelIdx).MacStr + " " + CStr(FenriraEquipToken(EquipmentIdx).ChannelState(ChannelIdx).Channel) + " Check Alive Count = " + CStr(FenriraEquipToken(EquipmentIdx).ChannelState(ChannelIdx).AliveCheck))
@@ -675,8 +675,8 @@ Public Class mainFrm
             ListenerRtpThread = New System.Threading.Thread(AddressOf ListenerThreadRtpProcess)
             ListenerRtpThread.Start()
 
-            ConverThread = New System.Threading.Thread(AddressOf ConverThreadThreadProcess)
-            ConverThread.Start()
+            ConvertThread = New System.Threading.Thread(AddressOf ConvertThreadProcess)
+            ConvertThread.Start()
         End If
 
     End Sub
@@ -693,7 +693,7 @@ Public Class mainFrm
         SearchFrm.ShowDialog()
     End Sub
 
-    Private Sub PlayPorgressBarShow(ByVal wavRoot As String)
+    Private Sub PlayProgressBarShow(ByVal wavRoot As String)
         Dim timeStr As String = GeneralService.MR_GetWavFileTimeString(wavRoot)
 
 
@@ -707,7 +707,7 @@ Public Class mainFrm
 
     End Sub
 
-    Private Sub StopPorgressBarShow()
+    Private Sub StopProgressBarShow()
         ToolStripStatusLabel2.Visible = False
         ToolStripProgressBar1.Value = 0
         ToolStripProgressBar1.Visible = False
@@ -765,13 +765,13 @@ Public Class mainFrm
     Private Sub ThreadMonitorTimer_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ThreadMonitorTimer.Tick
         Try
 
-            If ConverThread.ThreadState <> ThreadState.Running And ConverThread.ThreadState <> ThreadState.WaitSleepJoin Then
-                GeneralService.MR_WiteMessageTxt(ConverThread.ThreadState.ToString() + "==>Restart Thread")
-                ConverThread.Abort()
-                ConverThread = Nothing
+            If ConvertThread.ThreadState <> ThreadState.Running And ConvertThread.ThreadState <> ThreadState.WaitSleepJoin Then
+                GeneralService.MR_WriteMessageTxt(ConvertThread.ThreadState.ToString() + "==>Restart Thread")
+                ConvertThread.Abort()
+                ConvertThread = Nothing
                 System.Threading.Thread.Sleep(1000)
-                ConverThread = New System.Threading.Thread(AddressOf ConverThreadThreadProcess)
-                ConverThread.Start()
+                ConvertThread = New System.Threading.Thread(AddressOf ConvertThreadProcess)
+                ConvertThread.Start()
             End If
 
         Catch ex As Exception
@@ -848,7 +848,7 @@ Public Class mainFrm
                     My.Computer.FileSystem.DeleteFile(allRawRoot + "-TX.raw")
                 End If
                 If Sys_Delete_Chk2 Or Sys_Delete_Chk3 Then
-                    GeneralService.MR_WiteMessageTxt("已刪除-" + strErrMsg)
+                    GeneralService.MR_WriteMessageTxt("已刪除-" + strErrMsg)
                 End If
             End While
             sqlRead.Close()
@@ -857,11 +857,11 @@ Public Class mainFrm
                 sqlCmd = New SQLiteCommand("delete from mr_channel_recorder where StartTime < @DeleteTime", DBHandle.getSqlConnectionHandle)
                 sqlCmd.Parameters.AddWithValue("@DeleteTime", deleteTime)
                 If sqlCmd.ExecuteNonQuery() > 0 Then
-                    GeneralService.MR_WiteMessageTxt("已刪除-" + deleteTime + " 以前的錄音記錄")
+                    GeneralService.MR_WriteMessageTxt("已刪除-" + deleteTime + " 以前的錄音記錄")
                 End If
             End If
         Catch ex As Exception
-            GeneralService.MR_WiteMessageTxt(ex.Message)
+            GeneralService.MR_WriteMessageTxt(ex.Message)
         End Try
     End Sub
 End Class
