@@ -486,7 +486,7 @@ Public Class mainFrm
             Exit Sub
         End If
         ChannelToken = token
-        lvItem = Me.OnLineListView.FindItemWithText(ChannelToken.MacStr + ":" + CStr(ChannelToken.Channel))
+        lvItem = Me.OnLineListView.Items.Cast(Of ListViewItem).FirstOrDefault(Function(i) i.Text = ChannelToken.MacStr + ":" + CStr(ChannelToken.Channel))
         If Not IsNothing(lvItem) Then
             lvItem.UseItemStyleForSubItems = False
             lvItem.SubItems(0).Text = ChannelToken.MacStr + ":" + CStr(ChannelToken.Channel)

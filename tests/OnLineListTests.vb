@@ -56,6 +56,13 @@ Public Class OnLineListTests
     End Sub
 
     <Test>
+    Public Sub AChannelWhoseNumberBeginsAnotherKeepsItsOwnRow()
+        App.Command(10, 1, "0910")
+        App.Command(1, 1, "0901")
+        Assert.AreEqual({App.Mac & ":10 10 0910", App.Mac & ":1 1 0901"}, frm.OnLineListView.Items.Cast(Of ListViewItem).Select(Function(i) i.Text & " " & i.SubItems(1).Text & " " & i.SubItems(4).Text))
+    End Sub
+
+    <Test>
     Public Sub TheMessagePanelShowsTheListenerAndConverterMessagesAndClears()
         frm.DisplayMsgBtn.PerformClick()
         Assert.IsTrue(frm.ShowMessageTxt.Visible And frm.ClearMsgBtn.Visible)
@@ -73,7 +80,6 @@ Public Class OnLineListTests
     Public Sub CallsAtOnceWithTheMessagesShownEndAsStopAndTheWindowGoesOnAnswering()
         frm.DisplayMsgBtn.PerformClick()
         Dim n As Integer = 20
-        ' Channels 11 to 30: no row's text begins another's.
         Dim devices = Enumerable.Range(11, n).Select(Function(ch) Process.Start(New ProcessStartInfo("mono", "FenriraDevice.exe 127.0.0.1 " & App.Port & " " & App.Mac & " " & ch & " 09 02 " & App.Sound()) With {.UseShellExecute = False})).ToList()
         ' A frozen window never answers again: a thread of the test's own ends the run then.
         Dim beat As Date = Now
